@@ -1,4 +1,4 @@
-Partial Class LogUsersview
+Partial Public Class LogUsersview
     Inherits AspNetMaker9_Travel_System_Centralized
 
     Public LogUsers_view As cLogUsers_view

@@ -1,0 +1,50 @@
+-- Tables and columns that the admin pages use. Seed: the administrator login (admin / admin).
+CREATE TABLE [dbo].[Users] (
+  [UserID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [UserName] nvarchar(50) NOT NULL,
+  [Password] nvarchar(50) NULL,
+  [FullName] nvarchar(100) NULL,
+  [UserLevel] int NULL
+)
+GO
+CREATE TABLE [dbo].[UserLevelPermissions] (
+  [UserLevelID] int NOT NULL,
+  [TableName] nvarchar(255) NOT NULL,
+  [Permission] int NOT NULL,
+  PRIMARY KEY ([UserLevelID], [TableName])
+)
+GO
+CREATE TABLE [dbo].[Application] (
+  [ApplicationID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ApplicationName] nvarchar(100) NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ApplicationPhoto] (
+  [PhotoID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ApplicationID] int NULL,
+  [Name_AR] nvarchar(100) NULL,
+  [Name_EN] nvarchar(100) NULL,
+  [Photo] nvarchar(255) NULL,
+  [Sort] int NULL,
+  [Show] bit NULL,
+  [UserID_Add] int NULL,
+  [Date_Add] datetime NULL,
+  [UserID_Edit] int NULL,
+  [Date_Edit] datetime NULL
+)
+GO
+CREATE TABLE [dbo].[LogUsers] (
+  [Id] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [DateTime] datetime NULL,
+  [Script] nvarchar(255) NULL,
+  [User] nvarchar(50) NULL,
+  [Action] nvarchar(50) NULL,
+  [Table] nvarchar(100) NULL,
+  [Field] nvarchar(100) NULL,
+  [KeyValue] nvarchar(max) NULL,
+  [OldValue] nvarchar(max) NULL,
+  [NewValue] nvarchar(max) NULL
+)
+GO
+INSERT INTO [dbo].[Users] ([UserName], [Password], [FullName], [UserLevel]) VALUES ('admin', 'admin', 'Administrator', -1)
+GO
