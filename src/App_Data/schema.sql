@@ -48,3 +48,60 @@ CREATE TABLE [dbo].[LogUsers] (
 GO
 INSERT INTO [dbo].[Users] ([UserName], [Password], [FullName], [UserLevel]) VALUES ('admin', 'admin', 'Administrator', -1)
 GO
+CREATE TABLE [dbo].[Language] (
+  [LanguageID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [LanguageName] nvarchar(100) NOT NULL,
+  [LanguageCode] nvarchar(10) NULL,
+  [Description] nvarchar(255) NULL,
+  [LanguageIcon] nvarchar(255) NULL,
+  [UserID_Add] int NULL,
+  [Date_Add] datetime NULL,
+  [UserID_Edit] int NULL,
+  [Date_Edit] datetime NULL
+)
+GO
+CREATE TABLE [dbo].[SocialNetwork] (
+  [SocialNetworkID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [SocialNetworkName] nvarchar(100) NOT NULL,
+  [SocialNetworkIcon] nvarchar(255) NULL,
+  [UserID_Add] int NULL,
+  [Date_Add] datetime NULL,
+  [UserID_Edit] int NULL,
+  [Date_Edit] datetime NULL
+)
+GO
+CREATE TABLE [dbo].[Company] (
+  [CompanyID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CompanyName] nvarchar(100) NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ApplicationService] (
+  [ApplicationServiceID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [ApplicationServiceName] nvarchar(100) NOT NULL
+)
+GO
+CREATE TABLE [dbo].[Currency] (
+  [CurrencyID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CurrencyName] nvarchar(50) NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CompanyApplicationServices] (
+  [ComAppServ_ID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CompanyID] int NULL,
+  [ApplicationID] int NULL,
+  [ApplicationServiceID] int NULL,
+  [FromDate] datetime NULL,
+  [ToDate] datetime NULL,
+  [IsActive] bit NULL,
+  [Price] decimal(18,2) NULL,
+  [CurrencyID] int NULL,
+  [IsPaid] bit NULL,
+  [PayDate] datetime NULL,
+  [Email] nvarchar(100) NULL,
+  [Notes] nvarchar(max) NULL,
+  [UserID_Add] int NULL,
+  [Date_Add] datetime NULL,
+  [UserID_Edit] int NULL,
+  [Date_Edit] datetime NULL
+)
+GO

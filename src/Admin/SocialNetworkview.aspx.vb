@@ -1,0 +1,823 @@
+''' <summary>
+''' Web Forms page that shows one SocialNetwork record. All work is delegated to the nested
+''' cSocialNetwork_view object created in Page_Load.
+''' </summary>
+Public Class SocialNetworkview
+    Inherits AspNetMaker9_Travel_System_Centralized
+
+    '
+    ' Page Class
+    '
+    Public SocialNetwork_view As cSocialNetwork_view
+
+    '
+    ' Page class for table
+    '
+    Public Class cSocialNetwork_view
+        Inherits AspNetMakerPage
+        Implements IDisposable
+
+        ' Work variables
+        Private RsWrk As ArrayList
+        Private drWrk As System.Data.Common.DbDataReader
+        Private sSqlWrk As String
+        Private sWhereWrk As String
+        Private sFilterWrk As String
+        Private arwrk() As String
+        Private alwrk As ArrayList
+        Private odwrk As System.Collections.Specialized.OrderedDictionary
+        Private armultiwrk() As String
+
+        ' URLs
+        Public AddUrl As String = ""
+        Public EditUrl As String = ""
+        Public CopyUrl As String = ""
+        Public DeleteUrl As String = ""
+        Public ViewUrl As String = ""
+        Public ListUrl As String = ""
+        Public ExportPrintUrl As String = ""
+        Public ExportHtmlUrl As String = ""
+        Public ExportExcelUrl As String = ""
+        Public ExportWordUrl As String = ""
+        Public ExportXmlUrl As String = ""
+        Public ExportCsvUrl As String = ""
+        Public ExportPdfUrl As String = ""
+        Public InlineAddUrl As String = ""
+        Public InlineCopyUrl As String = ""
+        Public InlineEditUrl As String = ""
+        Public GridAddUrl As String = ""
+        Public GridEditUrl As String = ""
+        Public MultiDeleteUrl As String = ""
+        Public MultiUpdateUrl As String = ""
+
+        ' Page header and footer
+        Public PageHeader As String = ""
+        Public PageFooter As String = ""
+
+        ' Record counters
+        Public DisplayRecs As Integer
+        Public StartRec As Integer
+        Public StopRec As Integer
+        Public TotalRecs As Integer
+        Public RecRange As Integer
+        Public RecCnt As Integer
+        Public RecKey As New Hashtable
+        Public SearchWhere As String = ""
+        Public DbMasterFilter As String
+        Public DbDetailFilter As String
+        Public MasterRecordExists As Boolean
+        Public ExportOptions As cListOptions
+        Public Pager As Object
+
+#Region "Message Properties"
+
+        ' Messages
+        Public Property Message() As String
+            Get
+                ' Messages are stored in session, so a message set before a redirect is still
+                ' shown on the next page.
+                Return CType(ew_Session("Travel_System_Centralized_Message"), String)
+            End Get
+            Set(ByVal v As String)
+                ' Setting a message appends to the pending text through ew_AddMessage instead of
+                ' replacing it. The text keeps growing until ShowMessage clears it.
+                Dim sMessage As String = System.Convert.ToString(ew_Session("Travel_System_Centralized_Message"))
+                ew_AddMessage(sMessage, v)
+                ew_Session("Travel_System_Centralized_Message") = sMessage
+            End Set
+        End Property
+
+        Public Property FailureMessage() As String
+            Get
+                Return CType(ew_Session("Travel_System_Centralized_Failure_Message"), String)
+            End Get
+            Set(ByVal v As String)
+                Dim sMessage As String = System.Convert.ToString(ew_Session("Travel_System_Centralized_Failure_Message"))
+                ew_AddMessage(sMessage, v)
+                ew_Session("Travel_System_Centralized_Failure_Message") = sMessage
+            End Set
+        End Property
+
+        Public Property SuccessMessage() As String
+            Get
+                Return CType(ew_Session("Travel_System_Centralized_Success_Message"), String)
+            End Get
+            Set(ByVal v As String)
+                Dim sMessage As String = System.Convert.ToString(ew_Session("Travel_System_Centralized_Success_Message"))
+                ew_AddMessage(sMessage, v)
+                ew_Session("Travel_System_Centralized_Success_Message") = sMessage
+            End Set
+        End Property
+
+        Public Sub ShowMessage()
+            Dim sHtml As String
+            Dim sMessage As String = Message
+            ' Message_Showing gets the text by reference and may change or blank it before output.
+            ' Each kind is written and cleared only when non-empty, in the order normal, success,
+            ' failure.
+            Message_Showing(sMessage, "")
+            If ew_NotEmpty(sMessage) Then
+                sHtml = "<p class=""ewMessage"">" + sMessage + "</p>"
+                ew_Write(sHtml)
+                ew_Session("Travel_System_Centralized_Message") = "" ' Clear message
+            End If
+            Dim sSuccessMessage As String = SuccessMessage
+            Message_Showing(sSuccessMessage, "success")
+            If ew_NotEmpty(sSuccessMessage) Then
+                sHtml = "<p class=""ewSuccessMessage"">" + sSuccessMessage + "</p>"
+                ew_Write(sHtml)
+                ew_Session("Travel_System_Centralized_Success_Message") = "" ' Clear message
+            End If
+            Dim sErrorMessage As String = FailureMessage
+            Message_Showing(sErrorMessage, "failure")
+            If ew_NotEmpty(sErrorMessage) Then
+                sHtml = "<p class=""ewErrorMessage"">" + sErrorMessage + "</p>"
+                ew_Write(sHtml)
+                ew_Session("Travel_System_Centralized_Failure_Message") = "" ' Clear message
+            End If
+        End Sub
+
+#End Region
+
+#Region "Request Page Processing"
+
+        ' Page Url
+        Public ReadOnly Property PageUrl() As String
+            Get
+                ' The URL always ends in "?" or "&", so callers append "name=value" directly, e.g.
+                ' "...?t=<TableVar>&export=print".
+                Dim sUrl As String = ew_CurrentPage() + "?"
+                If SocialNetwork.UseTokenInUrl Then sUrl += "t=" + SocialNetwork.TableVar + "&" ' Add page token.
+                Return sUrl
+            End Get
+        End Property
+
+        ' Show Page Header
+        Public Sub ShowPageHeader()
+            Dim sHeader As String = PageHeader
+            Page_DataRendering(sHeader)
+            If ew_NotEmpty(sHeader) Then ' Header exists, display
+                ew_Write("<p class=""aspnetmaker"">" + sHeader + "</p>")
+            End If
+        End Sub
+
+        ' Show Page Footer
+        Public Sub ShowPageFooter()
+            Dim sFooter As String = PageFooter
+            Page_DataRendered(sFooter)
+            If ew_NotEmpty(sFooter) Then ' Footer exists, display
+                ew_Write("<p class=""aspnetmaker"">" + sFooter + "</p>")
+            End If
+        End Sub
+
+        ' Validate page request
+        Public Function IsPageRequest() As Boolean
+            If SocialNetwork.UseTokenInUrl Then
+                Dim bValidRequest As Boolean = False
+                If (ObjForm IsNot Nothing) Then
+                    ' When the token is required, a "t" in the query string overrides the form
+                    ' value. With neither present the request is rejected.
+                    bValidRequest = (SocialNetwork.TableVar = ObjForm.GetValue("t"))
+                End If
+                If (ew_Get("t") <> "") Then
+                    bValidRequest = (SocialNetwork.TableVar = ew_Get("t"))
+                End If
+                Return bValidRequest
+            Else
+                ' Without token use every request counts as valid.
+                Return True
+            End If
+        End Function
+
+        Public Shadows ReadOnly Property AspNetPage() As SocialNetworkview
+            Get
+                ' Valid only while the parent is a SocialNetworkview; the cast fails for any
+                ' other page type.
+                Return CType(m_ParentPage, SocialNetworkview)
+            End Get
+        End Property
+
+        ' Global page object name (required for low level functions in aspnetmaker*.vb)
+        Public Shadows Property SocialNetwork() As cSocialNetwork
+            Get
+                Return ParentPage.SocialNetwork
+            End Get
+            Set(ByVal v As cSocialNetwork)
+                ParentPage.SocialNetwork = v
+            End Set
+        End Property
+        Public Shadows Property Users() As cUsers
+            Get
+                Return ParentPage.Users
+            End Get
+            Set(ByVal v As cUsers)
+                ParentPage.Users = v
+            End Set
+        End Property
+
+#End Region
+
+#Region "Page Class Constructor"
+
+        '
+        ' Page class constructor
+        '
+        Public Sub New(ByRef APage As AspNetMaker9_Travel_System_Centralized)
+
+            ' Parent and page must be set first, because the shadowed table properties below read
+            ' through ParentPage.
+            m_ParentPage = APage
+            m_Page = Me
+
+            ' Page ID
+            m_PageID = "view"
+
+            ' Page object name
+            m_PageObjName = "SocialNetwork_view"
+            m_PageObjTypeName = "cSocialNetwork_view"
+
+            ' Language object
+            If Language Is Nothing Then
+                Language = New cLanguage(Me)
+            End If
+
+            ' Table object (SocialNetwork)
+            If SocialNetwork Is Nothing Then SocialNetwork = New cSocialNetwork(Me)
+
+            ' Table object (Users)
+            If Users Is Nothing Then Users = New cUsers(Me)
+
+            ' Table name
+            m_TableName = "SocialNetwork"
+
+            ' Initialize table object
+            m_Table = SocialNetwork
+            CurrentTable = SocialNetwork
+
+            ' Initialize
+            Dim sExport As String = ""
+
+            ' Get export parameters
+            If ew_NotEmpty(ew_Get("SocialNetworkID")) Then
+                ' The key is kept in RecKey and URL-encoded into every export link, so each export
+                ' targets the record being viewed. SocialNetworkID 12 adds "&SocialNetworkID=12"; without SocialNetworkID
+                ' the links carry no key.
+                RecKey("SocialNetworkID") = ew_Get("SocialNetworkID")
+                sExport = sExport & "&SocialNetworkID=" & ew_UrlEncode(RecKey("SocialNetworkID"))
+            End If
+
+            ' Export links
+            ExportPrintUrl = PageUrl & "export=print" & sExport
+            ExportHtmlUrl = PageUrl & "export=html" & sExport
+            ExportExcelUrl = PageUrl & "export=excel" & sExport
+            ExportWordUrl = PageUrl & "export=word" & sExport
+            ExportXmlUrl = PageUrl & "export=xml" & sExport
+            ExportCsvUrl = PageUrl & "export=csv" & sExport
+            ExportPdfUrl = PageUrl & "export=pdf" & sExport
+            ' An existing connection is reused. Page_Terminate disposes it.
+            If Conn Is Nothing Then
+                Conn = New cConnection
+            End If
+
+            ' Export options
+            ExportOptions = New cListOptions
+            ExportOptions.Tag = "span"
+            ExportOptions.Separator = "&nbsp;&nbsp;"
+
+        End Sub
+
+#End Region
+
+#Region "Page Class Functions"
+
+        '
+        ' Page_Init
+        '
+        Public Sub Page_Init()
+            Security = New cAdvancedSecurity(Me)
+
+            ' Check security for current user
+            If Not Security.IsLoggedIn Then
+                ' AutoLogin may establish a login, hence the second check below.
+                Security.AutoLogin()
+            End If
+            If Not Security.IsLoggedIn Then
+                Security.SaveLastUrl()
+                ' Page_Terminate with a URL ends the request through Response.Redirect, so the
+                ' later lines do not run for a redirected user.
+                Page_Terminate("login.aspx")
+            End If
+            Security.TablePermission_Loading()
+            ' Permissions are loaded for this table only. CanView below depends on them.
+            Security.LoadCurrentUserLevel(TableName)
+            Security.TablePermission_Loaded()
+            ' Checked again after the user level is loaded.
+            If Not Security.IsLoggedIn Then
+                Security.SaveLastUrl()
+                Page_Terminate("login.aspx")
+            End If
+            If Not Security.CanView Then
+                Security.SaveLastUrl()
+                ' A logged-in user without view rights is sent to the list page, not the login
+                ' page.
+                Page_Terminate("SocialNetworklist.aspx")
+            End If
+            Security.UserID_Loading()
+            If Security.IsLoggedIn Then Security.LoadUserID()
+            Security.UserID_Loaded()
+
+            ' Get export parameters
+            If ew_Get("export") <> "" Then
+                ' A query-string "export" wins over a posted "exporttype". Only an ordinary view
+                ' records ExportReturnUrl.
+                SocialNetwork.Export = ew_Get("export")
+            ElseIf ew_Post("exporttype") <> "" Then
+                SocialNetwork.Export = ew_Post("exporttype")
+            Else
+                SocialNetwork.ExportReturnUrl = ew_CurrentUrl()
+            End If
+            ' Export must be set before SetupExportOptions runs, because that method hides all
+            ' options while exporting.
+            gsExport = SocialNetwork.Export ' Get export parameter, used in header
+            gsExportFile = SocialNetwork.TableVar ' Get export file, used in header
+            Dim sContentType As String = IIf(ew_NotEmpty("utf-8"), ";charset=utf-8", "")
+            If ew_Get("SocialNetworkID") <> "" Then
+                ' The export file name joins TableVar and the key with "_". SocialNetworkID 12 gives
+                ' "<TableVar>_12"; without a key it is TableVar alone.
+                If gsExportFile <> "" Then gsExportFile &= "_"
+                gsExportFile &= ew_Get("SocialNetworkID")
+            End If
+
+            ' Setup export options
+            SetupExportOptions()
+            ParentPage.Page_Loading()
+
+            ' Page Load event
+            Page_Load()
+
+        End Sub
+
+        '
+        ' Page_Terminate
+        '
+        Public Sub Dispose() Implements IDisposable.Dispose
+            ' Terminates with an empty URL, so disposing never redirects.
+            Page_Terminate("")
+        End Sub
+        Public Sub Page_Terminate(ByVal url As String)
+
+            ' Page Unload event
+            Page_Unload()
+            ' Unload events run first, then the connection is closed, then the table objects are
+            ' disposed, and the redirect comes last. This lets the events still use an open
+            ' connection.
+            ParentPage.Page_Unloaded()
+
+            ' Global page terminating event (in userfn*.vb)
+            Page_Redirecting(url)
+
+            ' Close connection
+            Conn.Dispose()
+
+            ' Cleanup (for backward compatibility only)
+            SocialNetwork.Dispose()
+            Users.Dispose()
+
+            ' Go to URL if specified
+            If ew_NotEmpty(url) Then
+                ' Clearing drops any buffered output so that only the redirect is sent.
+                System.Web.HttpContext.Current.Response.Clear()
+                System.Web.HttpContext.Current.Response.Redirect(url)
+            End If
+
+        End Sub
+
+        '
+        ' Page main
+        '
+        Public Sub Page_Main()
+            Dim sReturnUrl As String = ""
+            Dim bMatchRecord As Boolean = False
+            If IsPageRequest() Then ' Validate request
+                If ew_Get("SocialNetworkID") <> "" Then
+                    ' Without SocialNetworkID the return URL is set to the list, but the load below still
+                    ' runs. The redirect happens after it.
+                    SocialNetwork.SocialNetworkID.QueryStringValue = ew_Get("SocialNetworkID")
+                    RecKey("SocialNetworkID") = SocialNetwork.SocialNetworkID.QueryStringValue
+                Else
+                    sReturnUrl = "SocialNetworklist.aspx" ' Return to list
+                End If
+
+                ' Load current record
+                SocialNetwork.CurrentAction = "I" ' Display form
+                ' CurrentAction is forced to "I" just above, so only the display case runs.
+                Select Case SocialNetwork.CurrentAction
+                    Case "I" ' Get a record to display
+                        If Not LoadRow() Then ' Load record based on key
+                            ' The "no record" text is added only when no other message is pending,
+                            ' so an earlier message is not buried under it.
+                            If ew_Empty(SuccessMessage) AndAlso ew_Empty(FailureMessage) Then
+                                FailureMessage = Language.Phrase("NoRecord") ' Set no record message
+                            End If
+                            sReturnUrl = "SocialNetworklist.aspx" ' No matching record, return to list
+                        End If
+                End Select
+            Else
+                sReturnUrl = "SocialNetworklist.aspx" ' Not page request, return to list
+            End If
+            ' A redirect ends the request, so RenderRow is reached only when a record was loaded.
+            If sReturnUrl <> "" Then Page_Terminate(sReturnUrl)
+
+            ' Render row
+            SocialNetwork.RowType = 1 ' View
+            ' Row type 1 is the view case that RenderRow fills in.
+            SocialNetwork.ResetAttrs()
+            RenderRow()
+
+        End Sub
+
+        ' Set up starting record parameters
+        Public Sub SetUpStartRec()
+            ' With DisplayRecs at 0 the page arithmetic below would divide by zero, so nothing is
+            ' changed.
+            If DisplayRecs = 0 Then
+                Return
+            End If
+            If IsPageRequest() Then ' Validate request
+                ' "start" takes precedence over "pageno". Non-numeric values are ignored.
+                If ew_Get("start") <> "" AndAlso IsNumeric(ew_Get("start")) Then
+                    StartRec = ew_ConvertToInt(ew_Get("start"))
+                    SocialNetwork.StartRecordNumber = StartRec
+                ElseIf ew_Get("pageno") <> "" AndAlso IsNumeric(ew_Get("pageno")) Then
+                    Dim nPageNo As Integer = ew_ConvertToInt(ew_Get("pageno"))
+                    ' With DisplayRecs 10, TotalRecs 95 and pageno 12 this gives 111. That value
+                    ' is clamped to the last page start, (94 \ 10 * 10) + 1 = 91.
+                    StartRec = (nPageNo - 1) * DisplayRecs + 1
+                    If StartRec <= 0 Then
+                        StartRec = 1
+                    ElseIf StartRec >= ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1 Then
+                        StartRec = ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1
+                    End If
+                    SocialNetwork.StartRecordNumber = StartRec
+                End If
+            End If
+            ' The stored start number is used even when no parameter was given, and it is
+            ' corrected below.
+            StartRec = SocialNetwork.StartRecordNumber
+
+            ' Check if correct start record counter
+            If StartRec <= 0 Then ' Avoid invalid start record counter
+                StartRec = 1 ' Reset start record counter
+                SocialNetwork.StartRecordNumber = StartRec
+            ElseIf StartRec > TotalRecs Then ' Avoid starting record > total records
+                ' With TotalRecs 0 this still gives 1, because VB integer division of -1 by 10
+                ' truncates to 0.
+                StartRec = ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1 ' Point to last page first record
+                SocialNetwork.StartRecordNumber = StartRec
+            ElseIf (StartRec - 1) Mod DisplayRecs <> 0 Then
+                ' Snaps to the first record of its page. A start of 37 with 10 per page becomes
+                ' 31.
+                StartRec = (StartRec - 1) \ DisplayRecs * DisplayRecs + 1 ' Point to page boundary
+                SocialNetwork.StartRecordNumber = StartRec
+            End If
+        End Sub
+
+        '
+        ' Load row based on key values
+        '
+        Public Function LoadRow() As Boolean
+            ' Row_Selecting gets the key filter by reference and may narrow or replace it before
+            ' the SQL is built.
+            Dim sFilter As String = SocialNetwork.KeyFilter
+
+            ' Call Row Selecting event
+            SocialNetwork.Row_Selecting(sFilter)
+
+            ' Load SQL based on filter
+            SocialNetwork.CurrentFilter = sFilter
+            Dim sSql As String = SocialNetwork.SQL
+            Dim res As Boolean = False
+            Dim dr As SqlClient.SqlDataReader = Nothing
+            Try
+                dr = Conn.GetTempDataReader(sSql)
+                ' Only the first matching row is read.
+                If Not dr.Read() Then
+                    res = False
+                Else
+                    LoadRowValues(dr) ' Load row values
+                    res = True
+                End If
+            Catch
+                res = False
+            Finally
+                ' The temporary reader is closed on every path, including after an error.
+                Conn.CloseTempDataReader()
+            End Try
+            Return res
+        End Function
+
+        '
+        ' Load row values from recordset
+        '
+        Public Sub LoadRowValues(ByRef dr As SqlClient.SqlDataReader)
+            If dr Is Nothing Then Return
+            Dim row As System.Collections.Specialized.OrderedDictionary = Conn.GetRow(dr)
+
+            ' Call Row Selected event
+            SocialNetwork.Row_Selected(row)
+            ' Row_Selected sees the row before the field values are copied, so any changes it
+            ' makes to the row are picked up here.
+            SocialNetwork.SocialNetworkID.DbValue = row("SocialNetworkID")
+            SocialNetwork.SocialNetworkName.DbValue = row("SocialNetworkName")
+            SocialNetwork.SocialNetworkIcon.Upload.DbValue = row("SocialNetworkIcon")
+            SocialNetwork.UserID_Add.DbValue = row("UserID_Add")
+            SocialNetwork.Date_Add.DbValue = row("Date_Add")
+            SocialNetwork.UserID_Edit.DbValue = row("UserID_Edit")
+            SocialNetwork.Date_Edit.DbValue = row("Date_Edit")
+        End Sub
+
+        '
+        ' Render row values based on field settings
+        '
+        Public Sub RenderRow()
+
+            ' Initialize URLs
+            AddUrl = SocialNetwork.AddUrl
+            EditUrl = SocialNetwork.EditUrl
+            CopyUrl = SocialNetwork.CopyUrl
+            DeleteUrl = SocialNetwork.DeleteUrl
+            ListUrl = SocialNetwork.ListUrl
+
+            ' Call Row_Rendering event
+            SocialNetwork.Row_Rendering()
+
+            ' Only the view row type is filled in. Other row types only get the URLs and the
+            ' rendering events.
+            If (SocialNetwork.RowType = 1) Then  ' View row
+
+                ' SocialNetworkName
+                SocialNetwork.SocialNetworkName.ViewValue = SocialNetwork.SocialNetworkName.CurrentValue
+                SocialNetwork.SocialNetworkName.ViewCustomAttributes = ""
+
+                ' SocialNetworkIcon
+                If Not IsDBNull(SocialNetwork.SocialNetworkIcon.Upload.DbValue) Then
+                    SocialNetwork.SocialNetworkIcon.ViewValue = SocialNetwork.SocialNetworkIcon.Upload.DbValue
+                Else
+                    SocialNetwork.SocialNetworkIcon.ViewValue = ""
+                End If
+                SocialNetwork.SocialNetworkIcon.ViewCustomAttributes = ""
+
+                ' UserID_Add
+                If ew_NotEmpty(SocialNetwork.UserID_Add.CurrentValue) Then
+                    sFilterWrk = "[UserID] = @UserID_Add"
+                    ew_SqlParams("UserID_Add") = SocialNetwork.UserID_Add.CurrentValue
+                    sSqlWrk = "SELECT [FullName] FROM [dbo].[Users]"
+                    sWhereWrk = ""
+                    If sFilterWrk <> "" Then
+                        If sWhereWrk <> "" Then sWhereWrk += " AND "
+                        sWhereWrk += "(" & sFilterWrk & ")"
+                    End If
+                    If sWhereWrk <> "" Then sSqlWrk += " WHERE " & sWhereWrk
+                    drWrk = Conn.GetTempDataReader(sSqlWrk)
+                    If drWrk.Read() Then
+                        SocialNetwork.UserID_Add.ViewValue = drWrk("FullName")
+                    Else
+                        SocialNetwork.UserID_Add.ViewValue = SocialNetwork.UserID_Add.CurrentValue
+                    End If
+                    Conn.CloseTempDataReader()
+                Else
+                    SocialNetwork.UserID_Add.ViewValue = System.DBNull.Value
+                End If
+                SocialNetwork.UserID_Add.ViewCustomAttributes = ""
+
+                ' Date_Add
+                SocialNetwork.Date_Add.ViewValue = SocialNetwork.Date_Add.CurrentValue
+                SocialNetwork.Date_Add.ViewValue = ew_FormatDateTime(SocialNetwork.Date_Add.ViewValue, 11)
+                SocialNetwork.Date_Add.ViewCustomAttributes = ""
+
+                ' UserID_Edit
+                If ew_NotEmpty(SocialNetwork.UserID_Edit.CurrentValue) Then
+                    sFilterWrk = "[UserID] = @UserID_Edit"
+                    ew_SqlParams("UserID_Edit") = SocialNetwork.UserID_Edit.CurrentValue
+                    sSqlWrk = "SELECT [FullName] FROM [dbo].[Users]"
+                    sWhereWrk = ""
+                    If sFilterWrk <> "" Then
+                        If sWhereWrk <> "" Then sWhereWrk += " AND "
+                        sWhereWrk += "(" & sFilterWrk & ")"
+                    End If
+                    If sWhereWrk <> "" Then sSqlWrk += " WHERE " & sWhereWrk
+                    drWrk = Conn.GetTempDataReader(sSqlWrk)
+                    If drWrk.Read() Then
+                        SocialNetwork.UserID_Edit.ViewValue = drWrk("FullName")
+                    Else
+                        SocialNetwork.UserID_Edit.ViewValue = SocialNetwork.UserID_Edit.CurrentValue
+                    End If
+                    Conn.CloseTempDataReader()
+                Else
+                    SocialNetwork.UserID_Edit.ViewValue = System.DBNull.Value
+                End If
+                SocialNetwork.UserID_Edit.ViewCustomAttributes = ""
+
+                ' Date_Edit
+                SocialNetwork.Date_Edit.ViewValue = SocialNetwork.Date_Edit.CurrentValue
+                SocialNetwork.Date_Edit.ViewValue = ew_FormatDateTime(SocialNetwork.Date_Edit.ViewValue, 11)
+                SocialNetwork.Date_Edit.ViewCustomAttributes = ""
+
+                ' SocialNetworkName
+                SocialNetwork.SocialNetworkName.LinkCustomAttributes = ""
+                SocialNetwork.SocialNetworkName.HrefValue = ""
+                SocialNetwork.SocialNetworkName.TooltipValue = ""
+
+                ' SocialNetworkIcon
+                SocialNetwork.SocialNetworkIcon.LinkCustomAttributes = ""
+                If Not IsDBNull(SocialNetwork.SocialNetworkIcon.Upload.DbValue) Then
+                    SocialNetwork.SocialNetworkIcon.HrefValue = ew_UploadPathEx(False, SocialNetwork.SocialNetworkIcon.UploadPath) & IIf(ew_NotEmpty(SocialNetwork.SocialNetworkIcon.ViewValue), Convert.ToString(SocialNetwork.SocialNetworkIcon.ViewValue), Convert.ToString(SocialNetwork.SocialNetworkIcon.CurrentValue))
+                    SocialNetwork.SocialNetworkIcon.LinkAttrs("target") = "_blank"
+                    If SocialNetwork.Export <> "" Then SocialNetwork.SocialNetworkIcon.HrefValue = ew_ConvertFullUrl(Convert.ToString(SocialNetwork.SocialNetworkIcon.HrefValue))
+                Else
+                    SocialNetwork.SocialNetworkIcon.HrefValue = ""
+                End If
+                SocialNetwork.SocialNetworkIcon.TooltipValue = ""
+
+                ' UserID_Add
+                SocialNetwork.UserID_Add.LinkCustomAttributes = ""
+                SocialNetwork.UserID_Add.HrefValue = ""
+                SocialNetwork.UserID_Add.TooltipValue = ""
+
+                ' Date_Add
+                SocialNetwork.Date_Add.LinkCustomAttributes = ""
+                SocialNetwork.Date_Add.HrefValue = ""
+                SocialNetwork.Date_Add.TooltipValue = ""
+
+                ' UserID_Edit
+                SocialNetwork.UserID_Edit.LinkCustomAttributes = ""
+                SocialNetwork.UserID_Edit.HrefValue = ""
+                SocialNetwork.UserID_Edit.TooltipValue = ""
+
+                ' Date_Edit
+                SocialNetwork.Date_Edit.LinkCustomAttributes = ""
+                SocialNetwork.Date_Edit.HrefValue = ""
+                SocialNetwork.Date_Edit.TooltipValue = ""
+            End If
+
+            ' Call Row Rendered event
+            If (SocialNetwork.RowType <> 6) Then ' Not aggregate init
+                SocialNetwork.Row_Rendered()
+            End If
+        End Sub
+
+        ' Setup export options
+        Public Sub SetupExportOptions()
+            Dim item As cListOption
+
+            ' Printer friendly
+            item = ExportOptions.Add("print")
+            ' Only the printer-friendly link is shown. The other formats are built but hidden.
+            item.Body = "<a href=""" & ExportPrintUrl & """>" & Language.Phrase("PrinterFriendly") & "</a>"
+            item.Visible = True
+
+            ' Export to Excel
+            item = ExportOptions.Add("excel")
+            item.Body = "<a href=""" & ExportExcelUrl & """>" & Language.Phrase("ExportToExcel") & "</a>"
+            item.Visible = False
+
+            ' Export to Word
+            item = ExportOptions.Add("word")
+            item.Body = "<a href=""" & ExportWordUrl & """>" & Language.Phrase("ExportToWord") & "</a>"
+            item.Visible = False
+
+            ' Export to Html
+            item = ExportOptions.Add("html")
+            item.Body = "<a href=""" & ExportHtmlUrl & """>" & Language.Phrase("ExportToHtml") & "</a>"
+            item.Visible = False
+
+            ' Export to Xml
+            item = ExportOptions.Add("xml")
+            item.Body = "<a href=""" & ExportXmlUrl & """>" & Language.Phrase("ExportToXml") & "</a>"
+            item.Visible = False
+
+            ' Export to Csv
+            item = ExportOptions.Add("csv")
+            item.Body = "<a href=""" & ExportCsvUrl & """>" & Language.Phrase("ExportToCsv") & "</a>"
+            item.Visible = False
+
+            ' Export to Pdf
+            item = ExportOptions.Add("pdf")
+            item.Body = "<a href=""" & ExportPdfUrl & """>" & Language.Phrase("ExportToPDF") & "</a>"
+            item.Visible = False
+
+            ' Export to Email
+            item = ExportOptions.Add("email")
+            ' The email dialog receives RecKey as JSON, so it targets the same record the page
+            ' shows.
+            item.Body = "<a name=""emf_SocialNetwork"" id=""emf_SocialNetwork"" href=""javascript:void(0)"" onclick=""ew_EmailDialogShow({lnk:'emf_SocialNetwork',hdr:ewLanguage.Phrase('ExportToEmail'),key:" & ew_ArrayToJsonAttr(RecKey) & ",sel:false})"">" & Language.Phrase("ExportToEmail") & "</a>"
+            item.Visible = False
+
+            ' Hide options for export
+            If ew_NotEmpty(SocialNetwork.Export) Then
+                ' While exporting no option links are shown, so they stay out of the exported
+                ' output.
+                ExportOptions.HideAllOptions()
+            End If
+        End Sub
+
+        ' Export PDF
+        Public Sub ExportPDF(ByVal html As String)
+            ew_DeleteTmpImages() ' Delete temp images
+            ew_Write("Missing PDF Export extension.")
+            ew_End()
+        End Sub
+
+#End Region
+
+#Region "Page Class Event Functions"
+
+        ' Page Load event
+        Public Sub Page_Load()
+
+            ' Page_Load (begin)
+
+
+            ' Page_Load (end)
+        End Sub
+
+        ' Page Unload event
+        Public Sub Page_Unload()
+
+            ' Page_Unload (begin)
+
+            ' Page_Unload (end)
+        End Sub
+
+        ' Page Redirecting event
+        Public Sub Page_Redirecting(ByRef url As String)
+
+            ' Page_Redirecting (begin)
+
+
+            ' Page_Redirecting (end)
+        End Sub
+
+        ' Message Showing event
+        ' type = ""|"success"|"failure"
+        Public Sub Message_Showing(ByRef msg As String, ByVal type As String)
+
+            ' Message_Showing (begin)
+
+
+            ' Message_Showing (end)
+        End Sub
+
+        ' Page Data Rendering event
+        Public Sub Page_DataRendering(ByRef header As String)
+
+            ' Page_DataRendering (begin)
+
+
+            ' Page_DataRendering (end)
+        End Sub
+
+        ' Page Data Rendered event
+        Public Sub Page_DataRendered(ByRef footer As String)
+
+            ' Page_DataRendered (begin)
+
+
+            ' Page_DataRendered (end)
+        End Sub
+
+#End Region
+
+    End Class
+
+#Region "Page Control Events"
+
+    '
+    ' Page Load event
+    '
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' The page object must exist before Page_Init, which may already redirect. Page_Main runs
+        ' only if Page_Init did not end the request.
+        SocialNetwork_view = New cSocialNetwork_view(Me)
+        CurrentPage = SocialNetwork_view
+        SocialNetwork_view.Page_Init()
+        ' Buffering holds output back, so a later redirect in Page_Terminate can clear it.
+        Response.Buffer = True
+
+        ' Page Load
+        ew_Header(False)
+        SocialNetwork_view.Page_Main()
+    End Sub
+
+    '
+    ' Page Unload event
+    '
+    Protected Sub Page_Unload(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' Guarded because the page object may not have been created. Dispose runs Page_Terminate
+        ' without a redirect.
+        If SocialNetwork_view IsNot Nothing Then SocialNetwork_view.Dispose()
+    End Sub
+
+#End Region
+
+End Class
