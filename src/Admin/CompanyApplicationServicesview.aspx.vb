@@ -74,13 +74,9 @@ Public Class CompanyApplicationServicesview
         ' Messages
         Public Property Message() As String
             Get
-                ' Messages are stored in session, so a message set before a redirect is still
-                ' shown on the next page.
                 Return CType(ew_Session("Travel_System_Centralized_Message"), String)
             End Get
             Set(ByVal v As String)
-                ' Setting a message appends to the pending text through ew_AddMessage instead of
-                ' replacing it. The text keeps growing until ShowMessage clears it.
                 Dim sMessage As String = System.Convert.ToString(ew_Session("Travel_System_Centralized_Message"))
                 ew_AddMessage(sMessage, v)
                 ew_Session("Travel_System_Centralized_Message") = sMessage
@@ -112,9 +108,6 @@ Public Class CompanyApplicationServicesview
         Public Sub ShowMessage()
             Dim sHtml As String
             Dim sMessage As String = Message
-            ' Message_Showing gets the text by reference and may change or blank it before output.
-            ' Each kind is written and cleared only when non-empty, in the order normal, success,
-            ' failure.
             Message_Showing(sMessage, "")
             If ew_NotEmpty(sMessage) Then
                 sHtml = "<p class=""ewMessage"">" + sMessage + "</p>"
@@ -144,8 +137,6 @@ Public Class CompanyApplicationServicesview
         ' Page Url
         Public ReadOnly Property PageUrl() As String
             Get
-                ' The URL always ends in "?" or "&", so callers append "name=value" directly, e.g.
-                ' "...?t=<TableVar>&export=print".
                 Dim sUrl As String = ew_CurrentPage() + "?"
                 If CompanyApplicationServices.UseTokenInUrl Then sUrl += "t=" + CompanyApplicationServices.TableVar + "&" ' Add page token.
                 Return sUrl
@@ -175,8 +166,6 @@ Public Class CompanyApplicationServicesview
             If CompanyApplicationServices.UseTokenInUrl Then
                 Dim bValidRequest As Boolean = False
                 If (ObjForm IsNot Nothing) Then
-                    ' When the token is required, a "t" in the query string overrides the form
-                    ' value. With neither present the request is rejected.
                     bValidRequest = (CompanyApplicationServices.TableVar = ObjForm.GetValue("t"))
                 End If
                 If (ew_Get("t") <> "") Then
@@ -184,15 +173,12 @@ Public Class CompanyApplicationServicesview
                 End If
                 Return bValidRequest
             Else
-                ' Without token use every request counts as valid.
                 Return True
             End If
         End Function
 
         Public Shadows ReadOnly Property AspNetPage() As CompanyApplicationServicesview
             Get
-                ' Valid only while the parent is a CompanyApplicationServicesview; the cast fails for any
-                ' other page type.
                 Return CType(m_ParentPage, CompanyApplicationServicesview)
             End Get
         End Property
@@ -256,8 +242,6 @@ Public Class CompanyApplicationServicesview
         '
         Public Sub New(ByRef APage As AspNetMaker9_Travel_System_Centralized)
 
-            ' Parent and page must be set first, because the shadowed table properties below read
-            ' through ParentPage.
             m_ParentPage = APage
             m_Page = Me
 
@@ -303,9 +287,6 @@ Public Class CompanyApplicationServicesview
 
             ' Get export parameters
             If ew_NotEmpty(ew_Get("ComAppServ_ID")) Then
-                ' The key is kept in RecKey and URL-encoded into every export link, so each export
-                ' targets the record being viewed. ComAppServ_ID 12 adds "&ComAppServ_ID=12"; without ComAppServ_ID
-                ' the links carry no key.
                 RecKey("ComAppServ_ID") = ew_Get("ComAppServ_ID")
                 sExport = sExport & "&ComAppServ_ID=" & ew_UrlEncode(RecKey("ComAppServ_ID"))
             End If
@@ -318,7 +299,6 @@ Public Class CompanyApplicationServicesview
             ExportXmlUrl = PageUrl & "export=xml" & sExport
             ExportCsvUrl = PageUrl & "export=csv" & sExport
             ExportPdfUrl = PageUrl & "export=pdf" & sExport
-            ' An existing connection is reused. Page_Terminate disposes it.
             If Conn Is Nothing Then
                 Conn = New cConnection
             End If
@@ -342,28 +322,21 @@ Public Class CompanyApplicationServicesview
 
             ' Check security for current user
             If Not Security.IsLoggedIn Then
-                ' AutoLogin may establish a login, hence the second check below.
                 Security.AutoLogin()
             End If
             If Not Security.IsLoggedIn Then
                 Security.SaveLastUrl()
-                ' Page_Terminate with a URL ends the request through Response.Redirect, so the
-                ' later lines do not run for a redirected user.
                 Page_Terminate("login.aspx")
             End If
             Security.TablePermission_Loading()
-            ' Permissions are loaded for this table only. CanView below depends on them.
             Security.LoadCurrentUserLevel(TableName)
             Security.TablePermission_Loaded()
-            ' Checked again after the user level is loaded.
             If Not Security.IsLoggedIn Then
                 Security.SaveLastUrl()
                 Page_Terminate("login.aspx")
             End If
             If Not Security.CanView Then
                 Security.SaveLastUrl()
-                ' A logged-in user without view rights is sent to the list page, not the login
-                ' page.
                 Page_Terminate("CompanyApplicationServiceslist.aspx")
             End If
             Security.UserID_Loading()
@@ -372,22 +345,16 @@ Public Class CompanyApplicationServicesview
 
             ' Get export parameters
             If ew_Get("export") <> "" Then
-                ' A query-string "export" wins over a posted "exporttype". Only an ordinary view
-                ' records ExportReturnUrl.
                 CompanyApplicationServices.Export = ew_Get("export")
             ElseIf ew_Post("exporttype") <> "" Then
                 CompanyApplicationServices.Export = ew_Post("exporttype")
             Else
                 CompanyApplicationServices.ExportReturnUrl = ew_CurrentUrl()
             End If
-            ' Export must be set before SetupExportOptions runs, because that method hides all
-            ' options while exporting.
             gsExport = CompanyApplicationServices.Export ' Get export parameter, used in header
             gsExportFile = CompanyApplicationServices.TableVar ' Get export file, used in header
             Dim sContentType As String = IIf(ew_NotEmpty("utf-8"), ";charset=utf-8", "")
             If ew_Get("ComAppServ_ID") <> "" Then
-                ' The export file name joins TableVar and the key with "_". ComAppServ_ID 12 gives
-                ' "<TableVar>_12"; without a key it is TableVar alone.
                 If gsExportFile <> "" Then gsExportFile &= "_"
                 gsExportFile &= ew_Get("ComAppServ_ID")
             End If
@@ -405,16 +372,12 @@ Public Class CompanyApplicationServicesview
         ' Page_Terminate
         '
         Public Sub Dispose() Implements IDisposable.Dispose
-            ' Terminates with an empty URL, so disposing never redirects.
             Page_Terminate("")
         End Sub
         Public Sub Page_Terminate(ByVal url As String)
 
             ' Page Unload event
             Page_Unload()
-            ' Unload events run first, then the connection is closed, then the table objects are
-            ' disposed, and the redirect comes last. This lets the events still use an open
-            ' connection.
             ParentPage.Page_Unloaded()
 
             ' Global page terminating event (in userfn*.vb)
@@ -433,7 +396,6 @@ Public Class CompanyApplicationServicesview
 
             ' Go to URL if specified
             If ew_NotEmpty(url) Then
-                ' Clearing drops any buffered output so that only the redirect is sent.
                 System.Web.HttpContext.Current.Response.Clear()
                 System.Web.HttpContext.Current.Response.Redirect(url)
             End If
@@ -448,8 +410,6 @@ Public Class CompanyApplicationServicesview
             Dim bMatchRecord As Boolean = False
             If IsPageRequest() Then ' Validate request
                 If ew_Get("ComAppServ_ID") <> "" Then
-                    ' Without ComAppServ_ID the return URL is set to the list, but the load below still
-                    ' runs. The redirect happens after it.
                     CompanyApplicationServices.ComAppServ_ID.QueryStringValue = ew_Get("ComAppServ_ID")
                     RecKey("ComAppServ_ID") = CompanyApplicationServices.ComAppServ_ID.QueryStringValue
                 Else
@@ -458,12 +418,9 @@ Public Class CompanyApplicationServicesview
 
                 ' Load current record
                 CompanyApplicationServices.CurrentAction = "I" ' Display form
-                ' CurrentAction is forced to "I" just above, so only the display case runs.
                 Select Case CompanyApplicationServices.CurrentAction
                     Case "I" ' Get a record to display
                         If Not LoadRow() Then ' Load record based on key
-                            ' The "no record" text is added only when no other message is pending,
-                            ' so an earlier message is not buried under it.
                             If ew_Empty(SuccessMessage) AndAlso ew_Empty(FailureMessage) Then
                                 FailureMessage = Language.Phrase("NoRecord") ' Set no record message
                             End If
@@ -473,69 +430,19 @@ Public Class CompanyApplicationServicesview
             Else
                 sReturnUrl = "CompanyApplicationServiceslist.aspx" ' Not page request, return to list
             End If
-            ' A redirect ends the request, so RenderRow is reached only when a record was loaded.
             If sReturnUrl <> "" Then Page_Terminate(sReturnUrl)
 
             ' Render row
             CompanyApplicationServices.RowType = 1 ' View
-            ' Row type 1 is the view case that RenderRow fills in.
             CompanyApplicationServices.ResetAttrs()
             RenderRow()
 
-        End Sub
-
-        ' Set up starting record parameters
-        Public Sub SetUpStartRec()
-            ' With DisplayRecs at 0 the page arithmetic below would divide by zero, so nothing is
-            ' changed.
-            If DisplayRecs = 0 Then
-                Return
-            End If
-            If IsPageRequest() Then ' Validate request
-                ' "start" takes precedence over "pageno". Non-numeric values are ignored.
-                If ew_Get("start") <> "" AndAlso IsNumeric(ew_Get("start")) Then
-                    StartRec = ew_ConvertToInt(ew_Get("start"))
-                    CompanyApplicationServices.StartRecordNumber = StartRec
-                ElseIf ew_Get("pageno") <> "" AndAlso IsNumeric(ew_Get("pageno")) Then
-                    Dim nPageNo As Integer = ew_ConvertToInt(ew_Get("pageno"))
-                    ' With DisplayRecs 10, TotalRecs 95 and pageno 12 this gives 111. That value
-                    ' is clamped to the last page start, (94 \ 10 * 10) + 1 = 91.
-                    StartRec = (nPageNo - 1) * DisplayRecs + 1
-                    If StartRec <= 0 Then
-                        StartRec = 1
-                    ElseIf StartRec >= ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1 Then
-                        StartRec = ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1
-                    End If
-                    CompanyApplicationServices.StartRecordNumber = StartRec
-                End If
-            End If
-            ' The stored start number is used even when no parameter was given, and it is
-            ' corrected below.
-            StartRec = CompanyApplicationServices.StartRecordNumber
-
-            ' Check if correct start record counter
-            If StartRec <= 0 Then ' Avoid invalid start record counter
-                StartRec = 1 ' Reset start record counter
-                CompanyApplicationServices.StartRecordNumber = StartRec
-            ElseIf StartRec > TotalRecs Then ' Avoid starting record > total records
-                ' With TotalRecs 0 this still gives 1, because VB integer division of -1 by 10
-                ' truncates to 0.
-                StartRec = ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1 ' Point to last page first record
-                CompanyApplicationServices.StartRecordNumber = StartRec
-            ElseIf (StartRec - 1) Mod DisplayRecs <> 0 Then
-                ' Snaps to the first record of its page. A start of 37 with 10 per page becomes
-                ' 31.
-                StartRec = (StartRec - 1) \ DisplayRecs * DisplayRecs + 1 ' Point to page boundary
-                CompanyApplicationServices.StartRecordNumber = StartRec
-            End If
         End Sub
 
         '
         ' Load row based on key values
         '
         Public Function LoadRow() As Boolean
-            ' Row_Selecting gets the key filter by reference and may narrow or replace it before
-            ' the SQL is built.
             Dim sFilter As String = CompanyApplicationServices.KeyFilter
 
             ' Call Row Selecting event
@@ -548,7 +455,6 @@ Public Class CompanyApplicationServicesview
             Dim dr As SqlClient.SqlDataReader = Nothing
             Try
                 dr = Conn.GetTempDataReader(sSql)
-                ' Only the first matching row is read.
                 If Not dr.Read() Then
                     res = False
                 Else
@@ -558,7 +464,6 @@ Public Class CompanyApplicationServicesview
             Catch
                 res = False
             Finally
-                ' The temporary reader is closed on every path, including after an error.
                 Conn.CloseTempDataReader()
             End Try
             Return res
@@ -573,8 +478,6 @@ Public Class CompanyApplicationServicesview
 
             ' Call Row Selected event
             CompanyApplicationServices.Row_Selected(row)
-            ' Row_Selected sees the row before the field values are copied, so any changes it
-            ' makes to the row are picked up here.
             CompanyApplicationServices.ComAppServ_ID.DbValue = row("ComAppServ_ID")
             CompanyApplicationServices.CompanyID.DbValue = row("CompanyID")
             CompanyApplicationServices.ApplicationID.DbValue = row("ApplicationID")
@@ -609,8 +512,6 @@ Public Class CompanyApplicationServicesview
             ' Call Row_Rendering event
             CompanyApplicationServices.Row_Rendering()
 
-            ' Only the view row type is filled in. Other row types only get the URLs and the
-            ' rendering events.
             If (CompanyApplicationServices.RowType = 1) Then  ' View row
 
                 ' CompanyID
@@ -901,7 +802,6 @@ Public Class CompanyApplicationServicesview
 
             ' Printer friendly
             item = ExportOptions.Add("print")
-            ' Only the printer-friendly link is shown. The other formats are built but hidden.
             item.Body = "<a href=""" & ExportPrintUrl & """>" & Language.Phrase("PrinterFriendly") & "</a>"
             item.Visible = True
 
@@ -937,15 +837,11 @@ Public Class CompanyApplicationServicesview
 
             ' Export to Email
             item = ExportOptions.Add("email")
-            ' The email dialog receives RecKey as JSON, so it targets the same record the page
-            ' shows.
             item.Body = "<a name=""emf_CompanyApplicationServices"" id=""emf_CompanyApplicationServices"" href=""javascript:void(0)"" onclick=""ew_EmailDialogShow({lnk:'emf_CompanyApplicationServices',hdr:ewLanguage.Phrase('ExportToEmail'),key:" & ew_ArrayToJsonAttr(RecKey) & ",sel:false})"">" & Language.Phrase("ExportToEmail") & "</a>"
             item.Visible = False
 
             ' Hide options for export
             If ew_NotEmpty(CompanyApplicationServices.Export) Then
-                ' While exporting no option links are shown, so they stay out of the exported
-                ' output.
                 ExportOptions.HideAllOptions()
             End If
         End Sub
@@ -1025,12 +921,9 @@ Public Class CompanyApplicationServicesview
     ' Page Load event
     '
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs)
-        ' The page object must exist before Page_Init, which may already redirect. Page_Main runs
-        ' only if Page_Init did not end the request.
         CompanyApplicationServices_view = New cCompanyApplicationServices_view(Me)
         CurrentPage = CompanyApplicationServices_view
         CompanyApplicationServices_view.Page_Init()
-        ' Buffering holds output back, so a later redirect in Page_Terminate can clear it.
         Response.Buffer = True
 
         ' Page Load
@@ -1042,8 +935,6 @@ Public Class CompanyApplicationServicesview
     ' Page Unload event
     '
     Protected Sub Page_Unload(ByVal sender As Object, ByVal e As System.EventArgs)
-        ' Guarded because the page object may not have been created. Dispose runs Page_Terminate
-        ' without a redirect.
         If CompanyApplicationServices_view IsNot Nothing Then CompanyApplicationServices_view.Dispose()
     End Sub
 

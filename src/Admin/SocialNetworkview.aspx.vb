@@ -74,13 +74,9 @@ Public Class SocialNetworkview
         ' Messages
         Public Property Message() As String
             Get
-                ' Messages are stored in session, so a message set before a redirect is still
-                ' shown on the next page.
                 Return CType(ew_Session("Travel_System_Centralized_Message"), String)
             End Get
             Set(ByVal v As String)
-                ' Setting a message appends to the pending text through ew_AddMessage instead of
-                ' replacing it. The text keeps growing until ShowMessage clears it.
                 Dim sMessage As String = System.Convert.ToString(ew_Session("Travel_System_Centralized_Message"))
                 ew_AddMessage(sMessage, v)
                 ew_Session("Travel_System_Centralized_Message") = sMessage
@@ -112,9 +108,6 @@ Public Class SocialNetworkview
         Public Sub ShowMessage()
             Dim sHtml As String
             Dim sMessage As String = Message
-            ' Message_Showing gets the text by reference and may change or blank it before output.
-            ' Each kind is written and cleared only when non-empty, in the order normal, success,
-            ' failure.
             Message_Showing(sMessage, "")
             If ew_NotEmpty(sMessage) Then
                 sHtml = "<p class=""ewMessage"">" + sMessage + "</p>"
@@ -144,8 +137,6 @@ Public Class SocialNetworkview
         ' Page Url
         Public ReadOnly Property PageUrl() As String
             Get
-                ' The URL always ends in "?" or "&", so callers append "name=value" directly, e.g.
-                ' "...?t=<TableVar>&export=print".
                 Dim sUrl As String = ew_CurrentPage() + "?"
                 If SocialNetwork.UseTokenInUrl Then sUrl += "t=" + SocialNetwork.TableVar + "&" ' Add page token.
                 Return sUrl
@@ -175,8 +166,6 @@ Public Class SocialNetworkview
             If SocialNetwork.UseTokenInUrl Then
                 Dim bValidRequest As Boolean = False
                 If (ObjForm IsNot Nothing) Then
-                    ' When the token is required, a "t" in the query string overrides the form
-                    ' value. With neither present the request is rejected.
                     bValidRequest = (SocialNetwork.TableVar = ObjForm.GetValue("t"))
                 End If
                 If (ew_Get("t") <> "") Then
@@ -184,15 +173,12 @@ Public Class SocialNetworkview
                 End If
                 Return bValidRequest
             Else
-                ' Without token use every request counts as valid.
                 Return True
             End If
         End Function
 
         Public Shadows ReadOnly Property AspNetPage() As SocialNetworkview
             Get
-                ' Valid only while the parent is a SocialNetworkview; the cast fails for any
-                ' other page type.
                 Return CType(m_ParentPage, SocialNetworkview)
             End Get
         End Property
@@ -224,8 +210,6 @@ Public Class SocialNetworkview
         '
         Public Sub New(ByRef APage As AspNetMaker9_Travel_System_Centralized)
 
-            ' Parent and page must be set first, because the shadowed table properties below read
-            ' through ParentPage.
             m_ParentPage = APage
             m_Page = Me
 
@@ -259,9 +243,6 @@ Public Class SocialNetworkview
 
             ' Get export parameters
             If ew_NotEmpty(ew_Get("SocialNetworkID")) Then
-                ' The key is kept in RecKey and URL-encoded into every export link, so each export
-                ' targets the record being viewed. SocialNetworkID 12 adds "&SocialNetworkID=12"; without SocialNetworkID
-                ' the links carry no key.
                 RecKey("SocialNetworkID") = ew_Get("SocialNetworkID")
                 sExport = sExport & "&SocialNetworkID=" & ew_UrlEncode(RecKey("SocialNetworkID"))
             End If
@@ -274,7 +255,6 @@ Public Class SocialNetworkview
             ExportXmlUrl = PageUrl & "export=xml" & sExport
             ExportCsvUrl = PageUrl & "export=csv" & sExport
             ExportPdfUrl = PageUrl & "export=pdf" & sExport
-            ' An existing connection is reused. Page_Terminate disposes it.
             If Conn Is Nothing Then
                 Conn = New cConnection
             End If
@@ -298,28 +278,21 @@ Public Class SocialNetworkview
 
             ' Check security for current user
             If Not Security.IsLoggedIn Then
-                ' AutoLogin may establish a login, hence the second check below.
                 Security.AutoLogin()
             End If
             If Not Security.IsLoggedIn Then
                 Security.SaveLastUrl()
-                ' Page_Terminate with a URL ends the request through Response.Redirect, so the
-                ' later lines do not run for a redirected user.
                 Page_Terminate("login.aspx")
             End If
             Security.TablePermission_Loading()
-            ' Permissions are loaded for this table only. CanView below depends on them.
             Security.LoadCurrentUserLevel(TableName)
             Security.TablePermission_Loaded()
-            ' Checked again after the user level is loaded.
             If Not Security.IsLoggedIn Then
                 Security.SaveLastUrl()
                 Page_Terminate("login.aspx")
             End If
             If Not Security.CanView Then
                 Security.SaveLastUrl()
-                ' A logged-in user without view rights is sent to the list page, not the login
-                ' page.
                 Page_Terminate("SocialNetworklist.aspx")
             End If
             Security.UserID_Loading()
@@ -328,22 +301,16 @@ Public Class SocialNetworkview
 
             ' Get export parameters
             If ew_Get("export") <> "" Then
-                ' A query-string "export" wins over a posted "exporttype". Only an ordinary view
-                ' records ExportReturnUrl.
                 SocialNetwork.Export = ew_Get("export")
             ElseIf ew_Post("exporttype") <> "" Then
                 SocialNetwork.Export = ew_Post("exporttype")
             Else
                 SocialNetwork.ExportReturnUrl = ew_CurrentUrl()
             End If
-            ' Export must be set before SetupExportOptions runs, because that method hides all
-            ' options while exporting.
             gsExport = SocialNetwork.Export ' Get export parameter, used in header
             gsExportFile = SocialNetwork.TableVar ' Get export file, used in header
             Dim sContentType As String = IIf(ew_NotEmpty("utf-8"), ";charset=utf-8", "")
             If ew_Get("SocialNetworkID") <> "" Then
-                ' The export file name joins TableVar and the key with "_". SocialNetworkID 12 gives
-                ' "<TableVar>_12"; without a key it is TableVar alone.
                 If gsExportFile <> "" Then gsExportFile &= "_"
                 gsExportFile &= ew_Get("SocialNetworkID")
             End If
@@ -361,16 +328,12 @@ Public Class SocialNetworkview
         ' Page_Terminate
         '
         Public Sub Dispose() Implements IDisposable.Dispose
-            ' Terminates with an empty URL, so disposing never redirects.
             Page_Terminate("")
         End Sub
         Public Sub Page_Terminate(ByVal url As String)
 
             ' Page Unload event
             Page_Unload()
-            ' Unload events run first, then the connection is closed, then the table objects are
-            ' disposed, and the redirect comes last. This lets the events still use an open
-            ' connection.
             ParentPage.Page_Unloaded()
 
             ' Global page terminating event (in userfn*.vb)
@@ -385,7 +348,6 @@ Public Class SocialNetworkview
 
             ' Go to URL if specified
             If ew_NotEmpty(url) Then
-                ' Clearing drops any buffered output so that only the redirect is sent.
                 System.Web.HttpContext.Current.Response.Clear()
                 System.Web.HttpContext.Current.Response.Redirect(url)
             End If
@@ -400,8 +362,6 @@ Public Class SocialNetworkview
             Dim bMatchRecord As Boolean = False
             If IsPageRequest() Then ' Validate request
                 If ew_Get("SocialNetworkID") <> "" Then
-                    ' Without SocialNetworkID the return URL is set to the list, but the load below still
-                    ' runs. The redirect happens after it.
                     SocialNetwork.SocialNetworkID.QueryStringValue = ew_Get("SocialNetworkID")
                     RecKey("SocialNetworkID") = SocialNetwork.SocialNetworkID.QueryStringValue
                 Else
@@ -410,12 +370,9 @@ Public Class SocialNetworkview
 
                 ' Load current record
                 SocialNetwork.CurrentAction = "I" ' Display form
-                ' CurrentAction is forced to "I" just above, so only the display case runs.
                 Select Case SocialNetwork.CurrentAction
                     Case "I" ' Get a record to display
                         If Not LoadRow() Then ' Load record based on key
-                            ' The "no record" text is added only when no other message is pending,
-                            ' so an earlier message is not buried under it.
                             If ew_Empty(SuccessMessage) AndAlso ew_Empty(FailureMessage) Then
                                 FailureMessage = Language.Phrase("NoRecord") ' Set no record message
                             End If
@@ -425,69 +382,19 @@ Public Class SocialNetworkview
             Else
                 sReturnUrl = "SocialNetworklist.aspx" ' Not page request, return to list
             End If
-            ' A redirect ends the request, so RenderRow is reached only when a record was loaded.
             If sReturnUrl <> "" Then Page_Terminate(sReturnUrl)
 
             ' Render row
             SocialNetwork.RowType = 1 ' View
-            ' Row type 1 is the view case that RenderRow fills in.
             SocialNetwork.ResetAttrs()
             RenderRow()
 
-        End Sub
-
-        ' Set up starting record parameters
-        Public Sub SetUpStartRec()
-            ' With DisplayRecs at 0 the page arithmetic below would divide by zero, so nothing is
-            ' changed.
-            If DisplayRecs = 0 Then
-                Return
-            End If
-            If IsPageRequest() Then ' Validate request
-                ' "start" takes precedence over "pageno". Non-numeric values are ignored.
-                If ew_Get("start") <> "" AndAlso IsNumeric(ew_Get("start")) Then
-                    StartRec = ew_ConvertToInt(ew_Get("start"))
-                    SocialNetwork.StartRecordNumber = StartRec
-                ElseIf ew_Get("pageno") <> "" AndAlso IsNumeric(ew_Get("pageno")) Then
-                    Dim nPageNo As Integer = ew_ConvertToInt(ew_Get("pageno"))
-                    ' With DisplayRecs 10, TotalRecs 95 and pageno 12 this gives 111. That value
-                    ' is clamped to the last page start, (94 \ 10 * 10) + 1 = 91.
-                    StartRec = (nPageNo - 1) * DisplayRecs + 1
-                    If StartRec <= 0 Then
-                        StartRec = 1
-                    ElseIf StartRec >= ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1 Then
-                        StartRec = ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1
-                    End If
-                    SocialNetwork.StartRecordNumber = StartRec
-                End If
-            End If
-            ' The stored start number is used even when no parameter was given, and it is
-            ' corrected below.
-            StartRec = SocialNetwork.StartRecordNumber
-
-            ' Check if correct start record counter
-            If StartRec <= 0 Then ' Avoid invalid start record counter
-                StartRec = 1 ' Reset start record counter
-                SocialNetwork.StartRecordNumber = StartRec
-            ElseIf StartRec > TotalRecs Then ' Avoid starting record > total records
-                ' With TotalRecs 0 this still gives 1, because VB integer division of -1 by 10
-                ' truncates to 0.
-                StartRec = ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1 ' Point to last page first record
-                SocialNetwork.StartRecordNumber = StartRec
-            ElseIf (StartRec - 1) Mod DisplayRecs <> 0 Then
-                ' Snaps to the first record of its page. A start of 37 with 10 per page becomes
-                ' 31.
-                StartRec = (StartRec - 1) \ DisplayRecs * DisplayRecs + 1 ' Point to page boundary
-                SocialNetwork.StartRecordNumber = StartRec
-            End If
         End Sub
 
         '
         ' Load row based on key values
         '
         Public Function LoadRow() As Boolean
-            ' Row_Selecting gets the key filter by reference and may narrow or replace it before
-            ' the SQL is built.
             Dim sFilter As String = SocialNetwork.KeyFilter
 
             ' Call Row Selecting event
@@ -500,7 +407,6 @@ Public Class SocialNetworkview
             Dim dr As SqlClient.SqlDataReader = Nothing
             Try
                 dr = Conn.GetTempDataReader(sSql)
-                ' Only the first matching row is read.
                 If Not dr.Read() Then
                     res = False
                 Else
@@ -510,7 +416,6 @@ Public Class SocialNetworkview
             Catch
                 res = False
             Finally
-                ' The temporary reader is closed on every path, including after an error.
                 Conn.CloseTempDataReader()
             End Try
             Return res
@@ -525,8 +430,6 @@ Public Class SocialNetworkview
 
             ' Call Row Selected event
             SocialNetwork.Row_Selected(row)
-            ' Row_Selected sees the row before the field values are copied, so any changes it
-            ' makes to the row are picked up here.
             SocialNetwork.SocialNetworkID.DbValue = row("SocialNetworkID")
             SocialNetwork.SocialNetworkName.DbValue = row("SocialNetworkName")
             SocialNetwork.SocialNetworkIcon.Upload.DbValue = row("SocialNetworkIcon")
@@ -551,8 +454,6 @@ Public Class SocialNetworkview
             ' Call Row_Rendering event
             SocialNetwork.Row_Rendering()
 
-            ' Only the view row type is filled in. Other row types only get the URLs and the
-            ' rendering events.
             If (SocialNetwork.RowType = 1) Then  ' View row
 
                 ' SocialNetworkName
@@ -672,7 +573,6 @@ Public Class SocialNetworkview
 
             ' Printer friendly
             item = ExportOptions.Add("print")
-            ' Only the printer-friendly link is shown. The other formats are built but hidden.
             item.Body = "<a href=""" & ExportPrintUrl & """>" & Language.Phrase("PrinterFriendly") & "</a>"
             item.Visible = True
 
@@ -708,15 +608,11 @@ Public Class SocialNetworkview
 
             ' Export to Email
             item = ExportOptions.Add("email")
-            ' The email dialog receives RecKey as JSON, so it targets the same record the page
-            ' shows.
             item.Body = "<a name=""emf_SocialNetwork"" id=""emf_SocialNetwork"" href=""javascript:void(0)"" onclick=""ew_EmailDialogShow({lnk:'emf_SocialNetwork',hdr:ewLanguage.Phrase('ExportToEmail'),key:" & ew_ArrayToJsonAttr(RecKey) & ",sel:false})"">" & Language.Phrase("ExportToEmail") & "</a>"
             item.Visible = False
 
             ' Hide options for export
             If ew_NotEmpty(SocialNetwork.Export) Then
-                ' While exporting no option links are shown, so they stay out of the exported
-                ' output.
                 ExportOptions.HideAllOptions()
             End If
         End Sub
@@ -796,12 +692,9 @@ Public Class SocialNetworkview
     ' Page Load event
     '
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs)
-        ' The page object must exist before Page_Init, which may already redirect. Page_Main runs
-        ' only if Page_Init did not end the request.
         SocialNetwork_view = New cSocialNetwork_view(Me)
         CurrentPage = SocialNetwork_view
         SocialNetwork_view.Page_Init()
-        ' Buffering holds output back, so a later redirect in Page_Terminate can clear it.
         Response.Buffer = True
 
         ' Page Load
@@ -813,8 +706,6 @@ Public Class SocialNetworkview
     ' Page Unload event
     '
     Protected Sub Page_Unload(ByVal sender As Object, ByVal e As System.EventArgs)
-        ' Guarded because the page object may not have been created. Dispose runs Page_Terminate
-        ' without a redirect.
         If SocialNetwork_view IsNot Nothing Then SocialNetwork_view.Dispose()
     End Sub
 
