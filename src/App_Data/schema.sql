@@ -48,3 +48,36 @@ CREATE TABLE [dbo].[LogUsers] (
 GO
 INSERT INTO [dbo].[Users] ([UserName], [Password], [FullName], [UserLevel]) VALUES ('admin', 'admin', 'Administrator', -1)
 GO
+CREATE TABLE [dbo].[Language] (
+  [LanguageID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [LanguageName] nvarchar(100) NULL,
+  [LanguageCode] nvarchar(10) NULL,
+  [Description] nvarchar(255) NULL,
+  [LanguageIcon] nvarchar(255) NULL,
+  [UserID_Add] int NULL,
+  [Date_Add] datetime NULL,
+  [UserID_Edit] int NULL,
+  [Date_Edit] datetime NULL
+)
+GO
+CREATE TABLE [dbo].[AgentsDictionary] (
+  [AgentID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [LanguageID] int NULL,
+  [AgentName] nvarchar(255) NULL,
+  [UserID_Add] int NULL,
+  [Date_Add] datetime NULL,
+  [UserID_Edit] int NULL,
+  [Date_Edit] datetime NULL
+)
+GO
+CREATE TABLE [dbo].[MailingList] (
+  [MailingListID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [RegisterDate] datetime NULL,
+  [Name] nvarchar(100) NULL,
+  [CompanyName] nvarchar(100) NULL,
+  [MobileNo] nvarchar(50) NULL,
+  [Email] nvarchar(100) NULL,
+  [Active] bit NULL,
+  [Remove] bit NULL
+)
+GO
