@@ -48,3 +48,17 @@ CREATE TABLE [dbo].[LogUsers] (
 GO
 INSERT INTO [dbo].[Users] ([UserName], [Password], [FullName], [UserLevel]) VALUES ('admin', 'admin', 'Administrator', -1)
 GO
+CREATE TABLE [dbo].[Company] (
+  [CompanyID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CompanyName] nvarchar(100) NOT NULL
+)
+GO
+CREATE TABLE [dbo].[CompanyFAQ] (
+  [FAQID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CompanyID] int NOT NULL,
+  [FAQName_Unused] nvarchar(100) NOT NULL,
+  [Sort] int NOT NULL,
+  [Show] bit NULL,
+  [ApplicationIDs] nvarchar(255) NOT NULL
+)
+GO
