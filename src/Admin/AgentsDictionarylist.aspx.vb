@@ -344,8 +344,8 @@ Public Class AgentsDictionarylist
                     StartRec = (nPageNo - 1) * DisplayRecs + 1
                     If StartRec <= 0 Then
                         StartRec = 1
-                    ElseIf StartRec >= ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1 Then
-                        StartRec = ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1
+                    ElseIf StartRec >= ((TotalRecs - 1) \ DisplayRecs) * DisplayRecs + 1 Then
+                        StartRec = ((TotalRecs - 1) \ DisplayRecs) * DisplayRecs + 1
                     End If
                     AgentsDictionary.StartRecordNumber = StartRec
                 End If
@@ -357,10 +357,10 @@ Public Class AgentsDictionarylist
                 StartRec = 1 ' Reset start record counter
                 AgentsDictionary.StartRecordNumber = StartRec
             ElseIf StartRec > TotalRecs Then ' Avoid starting record > total records
-                StartRec = ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1 ' Point to last page first record
+                StartRec = ((TotalRecs - 1) \ DisplayRecs) * DisplayRecs + 1 ' Point to last page first record
                 AgentsDictionary.StartRecordNumber = StartRec
             ElseIf (StartRec - 1) Mod DisplayRecs <> 0 Then
-                StartRec = (StartRec - 1) \ DisplayRecs * DisplayRecs + 1 ' Point to page boundary
+                StartRec = ((StartRec - 1) \ DisplayRecs) * DisplayRecs + 1 ' Point to page boundary
                 AgentsDictionary.StartRecordNumber = StartRec
             End If
         End Sub

@@ -340,8 +340,8 @@ Public Class MailingListlist
                     StartRec = (nPageNo - 1) * DisplayRecs + 1
                     If StartRec <= 0 Then
                         StartRec = 1
-                    ElseIf StartRec >= ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1 Then
-                        StartRec = ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1
+                    ElseIf StartRec >= ((TotalRecs - 1) \ DisplayRecs) * DisplayRecs + 1 Then
+                        StartRec = ((TotalRecs - 1) \ DisplayRecs) * DisplayRecs + 1
                     End If
                     MailingList.StartRecordNumber = StartRec
                 End If
@@ -353,10 +353,10 @@ Public Class MailingListlist
                 StartRec = 1 ' Reset start record counter
                 MailingList.StartRecordNumber = StartRec
             ElseIf StartRec > TotalRecs Then ' Avoid starting record > total records
-                StartRec = ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1 ' Point to last page first record
+                StartRec = ((TotalRecs - 1) \ DisplayRecs) * DisplayRecs + 1 ' Point to last page first record
                 MailingList.StartRecordNumber = StartRec
             ElseIf (StartRec - 1) Mod DisplayRecs <> 0 Then
-                StartRec = (StartRec - 1) \ DisplayRecs * DisplayRecs + 1 ' Point to page boundary
+                StartRec = ((StartRec - 1) \ DisplayRecs) * DisplayRecs + 1 ' Point to page boundary
                 MailingList.StartRecordNumber = StartRec
             End If
         End Sub
@@ -408,7 +408,7 @@ Public Class MailingListlist
             If (MailingList.RowType = EW_ROWTYPE_VIEW) Then  ' View row
 
                 ' RegisterDate
-                MailingList.RegisterDate.ViewValue = ew_FormatDateTime(MailingList.RegisterDate.CurrentValue, 11)
+                MailingList.RegisterDate.ViewValue = ew_FormatDateTime(MailingList.RegisterDate.CurrentValue, 5)
                 MailingList.RegisterDate.ViewCustomAttributes = ""
 
                 ' Name
