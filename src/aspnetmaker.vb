@@ -91,11 +91,14 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
     End Property
 
     ' The posted form, made on first use
-    Public Shared ReadOnly Property ObjForm As cFormObj
+    Public Shared Property ObjForm As cFormObj
         Get
             If ew_Item("ObjForm") Is Nothing Then ew_Item("ObjForm") = New cFormObj
             Return ew_Item("ObjForm")
         End Get
+        Set(ByVal value As cFormObj)
+            ew_Item("ObjForm") = value
+        End Set
     End Property
 
     Public Shared Property gsExport As String

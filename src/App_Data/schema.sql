@@ -48,3 +48,10 @@ CREATE TABLE [dbo].[LogUsers] (
 GO
 INSERT INTO [dbo].[Users] ([UserName], [Password], [FullName], [UserLevel]) VALUES ('admin', 'admin', 'Administrator', -1)
 GO
+CREATE TABLE [dbo].[ClientContactType] (
+  [ClientContactTypeID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [TypeName] nvarchar(50) NOT NULL,
+  [Sort] int NULL,
+  [Show] bit NULL
+)
+GO
