@@ -11,6 +11,7 @@ Partial Public Class ClientContactTypeadd
     Inherits AspNetMaker9_Travel_System_Centralized
 
     Public ClientContactType_add As cClientContactType_add
+    Protected selwrk As String
 
     '
     ' Page class

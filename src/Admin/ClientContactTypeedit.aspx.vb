@@ -11,6 +11,7 @@ Partial Public Class ClientContactTypeedit
     Inherits AspNetMaker9_Travel_System_Centralized
 
     Public ClientContactType_edit As cClientContactType_edit
+    Protected selwrk As String
 
     '
     ' Page class
