@@ -114,6 +114,13 @@ CREATE TABLE [dbo].[CompanyFAQ] (
   [ApplicationIDs] nvarchar(255) NOT NULL
 )
 GO
+CREATE TABLE [dbo].[ClientContactType] (
+  [ClientContactTypeID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [TypeName] nvarchar(50) NOT NULL,
+  [Sort] int NULL,
+  [Show] bit NULL
+)
+GO
 CREATE TABLE [dbo].[AgentsDictionary] (
   [AgentID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
   [LanguageID] int NULL,
