@@ -465,12 +465,12 @@ Public Class ApplicationPhotoview
                 ElseIf ew_Get("pageno") <> "" AndAlso IsNumeric(ew_Get("pageno")) Then
                     Dim nPageNo As Integer = ew_ConvertToInt(ew_Get("pageno"))
                     ' With DisplayRecs 10, TotalRecs 95 and pageno 12 this gives 111. That value
-                    ' is clamped to the last page start, (94 \ 10 * 10) + 1 = 91.
+                    ' is clamped to the last page start, (94 \ 10) * 10 + 1 = 91.
                     StartRec = (nPageNo - 1) * DisplayRecs + 1
                     If StartRec <= 0 Then
                         StartRec = 1
-                    ElseIf StartRec >= ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1 Then
-                        StartRec = ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1
+                    ElseIf StartRec >= ((TotalRecs - 1) \ DisplayRecs) * DisplayRecs + 1 Then
+                        StartRec = ((TotalRecs - 1) \ DisplayRecs) * DisplayRecs + 1
                     End If
                     ApplicationPhoto.StartRecordNumber = StartRec
                 End If
@@ -486,12 +486,12 @@ Public Class ApplicationPhotoview
             ElseIf StartRec > TotalRecs Then ' Avoid starting record > total records
                 ' With TotalRecs 0 this still gives 1, because VB integer division of -1 by 10
                 ' truncates to 0.
-                StartRec = ((TotalRecs - 1) \ DisplayRecs * DisplayRecs) + 1 ' Point to last page first record
+                StartRec = ((TotalRecs - 1) \ DisplayRecs) * DisplayRecs + 1 ' Point to last page first record
                 ApplicationPhoto.StartRecordNumber = StartRec
             ElseIf (StartRec - 1) Mod DisplayRecs <> 0 Then
                 ' Snaps to the first record of its page. A start of 37 with 10 per page becomes
                 ' 31.
-                StartRec = (StartRec - 1) \ DisplayRecs * DisplayRecs + 1 ' Point to page boundary
+                StartRec = ((StartRec - 1) \ DisplayRecs) * DisplayRecs + 1 ' Point to page boundary
                 ApplicationPhoto.StartRecordNumber = StartRec
             End If
         End Sub
