@@ -105,3 +105,40 @@ CREATE TABLE [dbo].[CompanyApplicationServices] (
   [Date_Edit] datetime NULL
 )
 GO
+CREATE TABLE [dbo].[CompanyFAQ] (
+  [FAQID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [CompanyID] int NOT NULL,
+  [FAQName_Unused] nvarchar(100) NOT NULL,
+  [Sort] int NOT NULL,
+  [Show] bit NULL,
+  [ApplicationIDs] nvarchar(255) NOT NULL
+)
+GO
+CREATE TABLE [dbo].[ClientContactType] (
+  [ClientContactTypeID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [TypeName] nvarchar(50) NOT NULL,
+  [Sort] int NULL,
+  [Show] bit NULL
+)
+GO
+CREATE TABLE [dbo].[AgentsDictionary] (
+  [AgentID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [LanguageID] int NULL,
+  [AgentName] nvarchar(255) NULL,
+  [UserID_Add] int NULL,
+  [Date_Add] datetime NULL,
+  [UserID_Edit] int NULL,
+  [Date_Edit] datetime NULL
+)
+GO
+CREATE TABLE [dbo].[MailingList] (
+  [MailingListID] int IDENTITY(1,1) NOT NULL PRIMARY KEY,
+  [RegisterDate] datetime NULL,
+  [Name] nvarchar(100) NULL,
+  [CompanyName] nvarchar(100) NULL,
+  [MobileNo] nvarchar(50) NULL,
+  [Email] nvarchar(100) NULL,
+  [Active] bit NULL,
+  [Remove] bit NULL
+)
+GO
