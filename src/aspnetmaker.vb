@@ -1,7 +1,3 @@
-Imports System.Data.SqlClient
-Imports System.Collections.Specialized
-Imports System.Configuration
-
 ''' <summary>
 ''' Base of every admin page: the request-scoped page state (connection, security, language,
 ''' current page and table), the table and field base classes and the shared ew_* helpers.

@@ -1,12 +1,3 @@
-Option Strict Off
-Option Explicit On
-Imports System.Data
-Imports System.Data.Common
-Imports System.Data.SqlClient
-Imports System.Collections.Specialized
-Imports System.Web
-
-
 Partial Public Class ClientContactTypeedit
     Inherits AspNetMaker9_Travel_System_Centralized
 

@@ -3,14 +3,6 @@
 ' Usage: dotnet SqlServerStandIn.dll --port N --data FILE --schema SCRIPT
 ' (or SQLSTANDIN_PORT / SQLSTANDIN_DATA / SQLSTANDIN_SCHEMA). FILE is attached as schema "dbo"; when it does
 ' not exist it is created by running SCRIPT (batches separated by lines holding only GO).
-Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Numerics
-Imports System.Text
-Imports System.Text.RegularExpressions
-Imports System.Threading
-Imports Microsoft.Data.Sqlite
 
 Module Program
     ' SQL_Latin1_General_CP1_CI_AS

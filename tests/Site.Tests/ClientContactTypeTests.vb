@@ -1,6 +1,3 @@
-Imports System.Net
-Imports Xunit
-
 ' The add and edit pages of client contact types.
 <Collection("Site")>
 Public Class ClientContactTypeTests

@@ -1,6 +1,3 @@
-Imports System.Net
-Imports Xunit
-
 <Collection("Site")>
 Public Class CompanyFAQTests
     Private ReadOnly Site As SiteFixture

@@ -1,6 +1,3 @@
-Imports System.Net
-Imports Xunit
-
 ' The view pages of languages, social networks and company application services.
 <Collection("Site")>
 Public Class LanguageNetworkServiceViewTests

@@ -1,6 +1,3 @@
-Imports System.Text.RegularExpressions
-Imports Xunit
-
 <Collection("Site")>
 Public Class ListPagesTests
     Private ReadOnly Site As SiteFixture

@@ -1,6 +1,3 @@
-Imports System.Net
-Imports Xunit
-
 ' Issue 2: sign-in, the two first view pages and rights per user level.
 <Collection("Site")>
 Public Class SignInAndViewTests

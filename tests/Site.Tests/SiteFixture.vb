@@ -1,9 +1,3 @@
-Imports System.Net
-Imports System.Net.Http
-Imports System.Net.Sockets
-Imports Microsoft.Data.Sqlite
-Imports Xunit
-
 <CollectionDefinition("Site")>
 Public Class SiteCollection
     Implements ICollectionFixture(Of SiteFixture)
