@@ -1,0 +1,1 @@
+<%@ Page Language="vb" Inherits="ASP.LogUsersview" %>
