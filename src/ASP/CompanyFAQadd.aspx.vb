@@ -24,7 +24,7 @@ Public Class CompanyFAQadd
             "<!--" & vbCrLf &
             "var CompanyFAQ_add = new ew_Form(""CompanyFAQ_add"");" & vbCrLf &
             "// Validate form" & vbCrLf &
-            "CompanyFAQ_add.Validate = function() {" & vbCrLf &
+            "CompanyFAQ_add.Validate = function(fobj) {" & vbCrLf &
             vbTab & "if (!this.ValidateRequired)" & vbCrLf &
             vbTab & vbTab & "return true; // ignore validation" & vbCrLf &
             vbTab & "var infix = """";" & vbCrLf &
@@ -61,7 +61,7 @@ Public Class CompanyFAQadd
         ' onsubmit returns Validate's result, and a false result cancels the post.
         writer.Write("//-->" & vbCrLf &
             "</script>" & vbCrLf &
-            "<form name=""fCompanyFAQadd"" id=""fCompanyFAQadd"" action=""CompanyFAQadd.aspx"" method=""post"" onsubmit=""return CompanyFAQ_add.Validate();"">" & vbCrLf &
+            "<form name=""fCompanyFAQadd"" id=""fCompanyFAQadd"" action=""CompanyFAQadd.aspx"" method=""post"" onsubmit=""return CompanyFAQ_add.Validate(this);"">" & vbCrLf &
             "<p><span id=""ewPageCaption"">")
         writer.Write(Language.Phrase("Add"))
         writer.Write("&nbsp;")

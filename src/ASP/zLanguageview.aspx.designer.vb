@@ -33,7 +33,7 @@ Public Class zLanguageview
                 "}" & vbCrLf & _
                 vbCrLf & _
                 "// Use JavaScript validation or not" & vbCrLf)
-            writer.Write(vbCrLf & "zLanguage_view.ValidateRequired = true; // uses JavaScript validation" & vbCrLf)
+            writer.Write(vbCrLf & "fzLanguageview.ValidateRequired = true; // uses JavaScript validation" & vbCrLf)
             writer.Write(vbCrLf & _
                 "// Dynamic selection lists" & vbCrLf & _
                 "</script>" & vbCrLf)

@@ -521,7 +521,8 @@ Public Class ApplicationPhotoview
                     LoadRowValues(dr) ' Load row values
                     res = True
                 End If
-            Catch
+            Catch ex As Exception
+                FailureMessage = ex.Message
                 res = False
             Finally
                 ' The temporary reader is closed on every path, including after an error.

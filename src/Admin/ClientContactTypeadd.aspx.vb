@@ -330,7 +330,7 @@ Partial Public Class ClientContactTypeadd
                 Case "I" ' Blank record, no action required
                 Case "C" ' Copy an existing record
                     If Not LoadRow() Then ' Load record based on key
-                        FailureMessage = Language.Phrase("NoRecord") ' No record found
+                        If ew_Empty(FailureMessage) Then FailureMessage = Language.Phrase("NoRecord") ' No record found, unless the query failed
                         Page_Terminate("ClientContactTypelist.aspx") ' No matching record, return to list
                     End If
                 Case "A" ' Add new record
@@ -424,7 +424,7 @@ Partial Public Class ClientContactTypeadd
             Dim dr As SqlDataReader = Nothing
             Try
                 dr = Conn.GetTempDataReader(sSql)
-                ' Any exception while reading is reported as no record found, and the Finally
+                ' An exception while reading is reported as a failure with its text, and the Finally
                 ' block closes the temporary reader on every path.
                 If dr.Read() Then
                     LoadRowValues(dr)
@@ -432,7 +432,8 @@ Partial Public Class ClientContactTypeadd
                     Return False ' Return false if no record found
                 End If
                 Return True
-            Catch
+            Catch ex As Exception
+                FailureMessage = ex.Message
                 Return False
             Finally
                 Conn.CloseTempDataReader()
@@ -614,7 +615,7 @@ Partial Public Class ClientContactTypeadd
                 ClientContactType.Sort.SetDbValue(rsnew, ClientContactType.Sort.CurrentValue, DBNull.Value, False)
 
                 ' Show
-                ClientContactType.Show.SetDbValue(rsnew, IIf((ClientContactType.Show.CurrentValue <> "") AndAlso (Not IsDBNull(ClientContactType.Show.CurrentValue)), True, False), DBNull.Value, False)
+                ClientContactType.Show.SetDbValue(rsnew, ew_ConvertToBool(ClientContactType.Show.CurrentValue), DBNull.Value, False)
 
             Catch ex As Exception
                 ' A failure while building the new values stops the add before Row_Inserting runs,

@@ -224,7 +224,7 @@ Partial Public Class ClientContactTypeedit
             Select Case ClientContactType.CurrentAction
                 Case "I" ' Get a record to display
                     If Not LoadRow() Then ' Load record based on key
-                        FailureMessage = Language.Phrase("NoRecord") ' No record found
+                        If ew_Empty(FailureMessage) Then FailureMessage = Language.Phrase("NoRecord") ' No record found, unless the query failed
                         Page_Terminate("ClientContactTypelist.aspx") ' No matching record, return to list
                     End If
                 Case "U" ' Update
@@ -285,7 +285,8 @@ Partial Public Class ClientContactTypeedit
                 If Not dr.Read() Then Return False ' Return false if no record found
                 LoadRowValues(dr)
                 Return True
-            Catch
+            Catch ex As Exception
+                FailureMessage = ex.Message
                 Return False
             Finally
                 Conn.CloseTempDataReader()
@@ -392,7 +393,7 @@ Partial Public Class ClientContactTypeedit
                 ClientContactType.Sort.SetDbValue(rsnew, ClientContactType.Sort.CurrentValue, DBNull.Value, False)
 
                 ' Show
-                ClientContactType.Show.SetDbValue(rsnew, IIf((ClientContactType.Show.CurrentValue <> "") AndAlso (Not IsDBNull(ClientContactType.Show.CurrentValue)), True, False), DBNull.Value, False)
+                ClientContactType.Show.SetDbValue(rsnew, ew_ConvertToBool(ClientContactType.Show.CurrentValue), DBNull.Value, False)
             Catch ex As Exception
                 FailureMessage = ex.Message
                 Return False

@@ -461,7 +461,8 @@ Public Class CompanyApplicationServicesview
                     LoadRowValues(dr) ' Load row values
                     res = True
                 End If
-            Catch
+            Catch ex As Exception
+                FailureMessage = ex.Message
                 res = False
             Finally
                 Conn.CloseTempDataReader()

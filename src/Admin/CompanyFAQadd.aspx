@@ -8,7 +8,7 @@
 <!--
 var CompanyFAQ_add = new ew_Form("CompanyFAQ_add");
 // Validate form
-CompanyFAQ_add.Validate = function() {
+CompanyFAQ_add.Validate = function(fobj) {
 	if (!this.ValidateRequired)
 		return true; // ignore validation
 	var infix = "";
@@ -38,7 +38,7 @@ CompanyFAQ_add.Validate = function() {
 CompanyFAQ_add.ValidateRequired = true; // uses JavaScript validation
 //-->
 </script>
-<form name="fCompanyFAQadd" id="fCompanyFAQadd" action="CompanyFAQadd.aspx" method="post" onsubmit="return CompanyFAQ_add.Validate();">
+<form name="fCompanyFAQadd" id="fCompanyFAQadd" action="CompanyFAQadd.aspx" method="post" onsubmit="return CompanyFAQ_add.Validate(this);">
 <p><span id="ewPageCaption"><%= Language.Phrase("Add") %>&nbsp;<%= Language.Phrase("TblTypeTABLE") %><%= CType(CompanyFAQ, cTable).TableCaption %></p>
 <p class="aspnetmaker"><a href="<%= CompanyFAQ.ReturnUrl %>"><%= Language.Phrase("GoBack") %></a></p>
 <%

@@ -319,7 +319,7 @@ Partial Public Class CompanyFAQadd
             CompanyFAQ.CompanyID.SetDbValue(rsnew, CompanyFAQ.CompanyID.CurrentValue, DBNull.Value, False)
             CompanyFAQ.FAQName_Unused.SetDbValue(rsnew, CompanyFAQ.FAQName_Unused.CurrentValue, DBNull.Value, False)
             CompanyFAQ.Sort.SetDbValue(rsnew, CompanyFAQ.Sort.CurrentValue, DBNull.Value, False)
-            CompanyFAQ.Show.SetDbValue(rsnew, ew_NotEmpty(CompanyFAQ.Show.CurrentValue), DBNull.Value, False)
+            CompanyFAQ.Show.SetDbValue(rsnew, ew_ConvertToBool(CompanyFAQ.Show.CurrentValue), DBNull.Value, False)
             CompanyFAQ.ApplicationIDs.SetDbValue(rsnew, CompanyFAQ.ApplicationIDs.CurrentValue, DBNull.Value, False)
 
             ' Call Row Inserting event

@@ -492,8 +492,8 @@ Partial Public Class LogUsersview
 			' LogUsers.SQL is built from CurrentFilter, so the filter must be set first.
 			Dim sSql As String = LogUsers.SQL
 			Try
-				' The temp reader is closed in Finally on every path. Any exception returns False,
-				' so a query error is handled like a missing row.
+				' The temp reader is closed in Finally on every path. An exception returns False
+				' with its text as the failure message, so a query error is not taken for a missing row.
 				dr = Conn.GetTempDataReader(sSql)
 				' Only the first matching row is used.
 				If Not dr.Read() Then
@@ -504,7 +504,8 @@ Partial Public Class LogUsersview
 					LoadRowValues(dr)
 					Return True
 				End If
-			Catch
+			Catch ex As Exception
+				FailureMessage = ex.Message
 				Return False
 			Finally
 				Conn.CloseTempDataReader()

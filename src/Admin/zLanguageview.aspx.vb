@@ -413,7 +413,8 @@ Public Class zLanguageview
                     LoadRowValues(dr) ' Load row values
                     res = True
                 End If
-            Catch
+            Catch ex As Exception
+                FailureMessage = ex.Message
                 res = False
             Finally
                 Conn.CloseTempDataReader()

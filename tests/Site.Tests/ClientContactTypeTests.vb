@@ -27,6 +27,8 @@ Public Class ClientContactTypeTests
         Assert.EndsWith("/Admin/ClientContactTypelist.aspx", result.Location)
         Site.GetPage(client, result.Location)
         Assert.Contains("<p class=""ewSuccessMessage"">Add succeeded</p>", Site.GetPage(client, "/Admin/ClientContactTypeadd.aspx").Body)
+        Site.Post(client, "/Admin/ClientContactTypeadd.aspx", ("a_add", "A"), ("x_TypeName", "Beeper"), ("x_Sort", "5"), ("x_Show", "0"))
+        Assert.Equal(0L, CLng(Site.Scalar("SELECT Show FROM ClientContactType WHERE TypeName = 'Beeper'")))
     End Sub
 
     <Fact>
@@ -42,7 +44,7 @@ Public Class ClientContactTypeTests
     <Fact>
     Public Sub EditChangesRow()
         Dim id = NewType("Telex", 7)
-        Dim result = Site.Post(SignedIn(), "/Admin/ClientContactTypeedit.aspx", ("a_edit", "U"), ("x_ClientContactTypeID", id.ToString()), ("x_TypeName", "Teletype"), ("x_Sort", "8"))
+        Dim result = Site.Post(SignedIn(), "/Admin/ClientContactTypeedit.aspx", ("a_edit", "U"), ("x_ClientContactTypeID", id.ToString()), ("x_TypeName", "Teletype"), ("x_Sort", "8"), ("x_Show", "0"))
         Assert.Equal(HttpStatusCode.Found, result.Status)
         Assert.Equal("Teletype|8|0", CStr(Site.Scalar("SELECT TypeName || '|' || Sort || '|' || Show FROM ClientContactType WHERE ClientContactTypeID = @p0", id)))
     End Sub

@@ -26,6 +26,8 @@ Public Class CompanyFAQTests
         Assert.Equal(HttpStatusCode.Found, result.Status)
         Assert.EndsWith("CompanyFAQlist.aspx", result.Location)
         Assert.Equal(app1 & "," & app2, CStr(Site.Scalar("SELECT ApplicationIDs FROM CompanyFAQ WHERE FAQName_Unused = 'Visas' AND CompanyID = @p0 AND Sort = 3 AND Show = 1", company)))
+        Site.Post(SignedIn(), "/Admin/CompanyFAQadd.aspx", ("x_CompanyID", company), ("x_FAQName_Unused", "Hidden"), ("x_Sort", "4"), ("x_Show", "0"), ("x_ApplicationIDs", app1), ("btnAction", "Add"))
+        Assert.Equal(0L, CLng(Site.Scalar("SELECT Show FROM CompanyFAQ WHERE FAQName_Unused = 'Hidden'")))
     End Sub
 
     <Fact>
@@ -34,6 +36,8 @@ Public Class CompanyFAQTests
         Dim page = Site.GetPage(SignedIn(), "/Admin/CompanyFAQadd.aspx")
         Assert.Equal(HttpStatusCode.OK, page.Status)
         Assert.Matches("<option value=""" & company & """>\s*Select Co\s*</option>", page.Body)
+        Assert.Contains("CompanyFAQ_add.Validate = function(fobj) {", page.Body)
+        Assert.Contains("onsubmit=""return CompanyFAQ_add.Validate(this);""", page.Body)
     End Sub
 
     <Fact>

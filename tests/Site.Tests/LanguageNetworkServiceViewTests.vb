@@ -24,6 +24,7 @@ Public Class LanguageNetworkServiceViewTests
         Assert.Equal(HttpStatusCode.OK, page.Status)
         Assert.Contains("<div>German</div>", page.Body)
         Assert.Contains("<div>Administrator</div>", page.Body)
+        Assert.Contains("fzLanguageview.ValidateRequired = true;", page.Body)
     End Sub
 
     <Fact>

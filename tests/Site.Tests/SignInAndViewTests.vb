@@ -64,6 +64,27 @@ Public Class SignInAndViewTests
         Assert.Contains("<p class=""ewErrorMessage"">No records found</p>", Site.GetPage(client, "/Admin/LogUsersview.aspx?Id=" & logId).Body)
     End Sub
 
+    <Theory>
+    <InlineData("ApplicationPhoto", "ApplicationPhotoview.aspx?PhotoID=1")>
+    <InlineData("LogUsers", "LogUsersview.aspx?Id=1")>
+    <InlineData("Language", "zLanguageview.aspx?LanguageID=1")>
+    <InlineData("SocialNetwork", "SocialNetworkview.aspx?SocialNetworkID=1")>
+    <InlineData("CompanyApplicationServices", "CompanyApplicationServicesview.aspx?ComAppServ_ID=1")>
+    <InlineData("ClientContactType", "ClientContactTypeadd.aspx?ClientContactTypeID=1")>
+    <InlineData("ClientContactType", "ClientContactTypeedit.aspx?ClientContactTypeID=1")>
+    Public Sub AFailingQueryShowsItsErrorNotNoRecord(table As String, page As String)
+        Dim client = AdminClient()
+        Site.Exec("ALTER TABLE [" & table & "] RENAME TO Broken")
+        Try
+            Assert.Equal(HttpStatusCode.Found, Site.GetPage(client, "/Admin/" & page).Status)
+        Finally
+            Site.Exec("ALTER TABLE Broken RENAME TO [" & table & "]")
+        End Try
+        Dim shown = Site.GetPage(client, "/Admin/ClientContactTypeadd.aspx").Body
+        Assert.Contains("no such table: dbo." & table, shown)
+        Assert.DoesNotContain("No records found", shown)
+    End Sub
+
     <Fact>
     Public Sub LogUsersViewShowsTheRow()
         Dim logId = Site.Scalar("INSERT INTO LogUsers ([DateTime], Script, [User], Action, [Table], Field, OldValue, NewValue) VALUES ('2026-03-04 05:06:07', 'Usersedit.aspx', 'admin', 'U', 'Users', 'FullName', 'Old Name', 'New Name'); SELECT last_insert_rowid()")
