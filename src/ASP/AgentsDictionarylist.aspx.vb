@@ -409,9 +409,9 @@ Public Class AgentsDictionarylist
             ElseIf Not AgentsDictionary.AllowAddDeleteRow AndAlso AgentsDictionary_list.StopRec = 0 Then
                 AgentsDictionary_list.StopRec = AgentsDictionary.GridAddRowCount
             End If
-            ' One render pass with row type 6 runs before any data row. Each data row below is
-            ' then rendered with row type 1.
-            AgentsDictionary.RowType = 6
+            ' One render pass with the aggregate-init row type runs before any data row. Each data
+            ' row below is then rendered as a view row.
+            AgentsDictionary.RowType = EW_ROWTYPE_AGGREGATEINIT
             AgentsDictionary.ResetAttrs()
             AgentsDictionary_list.RenderRow()
             AgentsDictionary_list.RowCnt = 0
@@ -443,7 +443,7 @@ Public Class AgentsDictionarylist
                         ' gridadd no record was read, so nothing is loaded.
                         AgentsDictionary_list.LoadRowValues(AgentsDictionary_list.Recordset)
                     End If
-                    AgentsDictionary.RowType = 1
+                    AgentsDictionary.RowType = EW_ROWTYPE_VIEW
                     ' Every data row gets mouse-over, mouse-out and click handlers. These go with
                     ' the highlight and select classes declared on the table element.
                     AspNetMaker9_Travel_System_Centralized.ew_SetAttr(AgentsDictionary.RowAttrs, New String(,) {{"onmouseover", "ew_MouseOver(event, this);"}, {"onmouseout", "ew_MouseOut(event, this);"}, {"onclick", "ew_Click(event, this);"}})

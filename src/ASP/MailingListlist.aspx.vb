@@ -424,7 +424,7 @@ Public Class MailingListlist
             End If
             ' RowType 6 gets one render pass before the data rows. RowCnt is zeroed after that
             ' pass, so the first data row on the page is numbered 1.
-            MailingList.RowType = 6
+            MailingList.RowType = EW_ROWTYPE_AGGREGATEINIT
             MailingList.ResetAttrs()
             MailingList_list.RenderRow()
             MailingList_list.RowCnt = 0
@@ -447,7 +447,7 @@ Public Class MailingListlist
                     If MailingList.CurrentAction <> "gridadd" Then
                         MailingList_list.LoadRowValues(MailingList_list.Recordset)
                     End If
-                    MailingList.RowType = 1
+                    MailingList.RowType = EW_ROWTYPE_VIEW
                     ' The mouse and click handlers are added after the reset. Putting them before
                     ' ResetAttrs would wipe them out.
                     AspNetMaker9_Travel_System_Centralized.ew_SetAttr(MailingList.RowAttrs, New String(,) {{"onmouseover", "ew_MouseOver(event, this);"}, {"onmouseout", "ew_MouseOut(event, this);"}, {"onclick", "ew_Click(event, this);"}})

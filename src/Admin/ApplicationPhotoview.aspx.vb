@@ -443,8 +443,8 @@ Public Class ApplicationPhotoview
             If sReturnUrl <> "" Then Page_Terminate(sReturnUrl)
 
             ' Render row
-            ApplicationPhoto.RowType = 1 ' View
-            ' Row type 1 is the view case that RenderRow fills in.
+            ApplicationPhoto.RowType = EW_ROWTYPE_VIEW ' View
+            ' The view row type is the case that RenderRow fills in.
             ApplicationPhoto.ResetAttrs()
             RenderRow()
 
@@ -575,7 +575,7 @@ Public Class ApplicationPhotoview
 
             ' Only the view row type is filled in. Other row types only get the URLs and the
             ' rendering events.
-            If (ApplicationPhoto.RowType = 1) Then  ' View row
+            If (ApplicationPhoto.RowType = EW_ROWTYPE_VIEW) Then  ' View row
 
                 ' ApplicationID
                 If ew_NotEmpty(ApplicationPhoto.ApplicationID.CurrentValue) Then
@@ -753,7 +753,7 @@ Public Class ApplicationPhotoview
             End If
 
             ' Call Row Rendered event
-            If (ApplicationPhoto.RowType <> 6) Then ' Not aggregate init
+            If (ApplicationPhoto.RowType <> EW_ROWTYPE_AGGREGATEINIT) Then ' Not aggregate init
                 ApplicationPhoto.Row_Rendered()
             End If
         End Sub

@@ -433,7 +433,7 @@ Public Class CompanyApplicationServicesview
             If sReturnUrl <> "" Then Page_Terminate(sReturnUrl)
 
             ' Render row
-            CompanyApplicationServices.RowType = 1 ' View
+            CompanyApplicationServices.RowType = EW_ROWTYPE_VIEW ' View
             CompanyApplicationServices.ResetAttrs()
             RenderRow()
 
@@ -513,7 +513,7 @@ Public Class CompanyApplicationServicesview
             ' Call Row_Rendering event
             CompanyApplicationServices.Row_Rendering()
 
-            If (CompanyApplicationServices.RowType = 1) Then  ' View row
+            If (CompanyApplicationServices.RowType = EW_ROWTYPE_VIEW) Then  ' View row
 
                 ' CompanyID
                 If ew_NotEmpty(CompanyApplicationServices.CompanyID.CurrentValue) Then
@@ -792,7 +792,7 @@ Public Class CompanyApplicationServicesview
             End If
 
             ' Call Row Rendered event
-            If (CompanyApplicationServices.RowType <> 6) Then ' Not aggregate init
+            If (CompanyApplicationServices.RowType <> EW_ROWTYPE_AGGREGATEINIT) Then ' Not aggregate init
                 CompanyApplicationServices.Row_Rendered()
             End If
         End Sub

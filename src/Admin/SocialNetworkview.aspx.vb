@@ -385,7 +385,7 @@ Public Class SocialNetworkview
             If sReturnUrl <> "" Then Page_Terminate(sReturnUrl)
 
             ' Render row
-            SocialNetwork.RowType = 1 ' View
+            SocialNetwork.RowType = EW_ROWTYPE_VIEW ' View
             SocialNetwork.ResetAttrs()
             RenderRow()
 
@@ -455,7 +455,7 @@ Public Class SocialNetworkview
             ' Call Row_Rendering event
             SocialNetwork.Row_Rendering()
 
-            If (SocialNetwork.RowType = 1) Then  ' View row
+            If (SocialNetwork.RowType = EW_ROWTYPE_VIEW) Then  ' View row
 
                 ' SocialNetworkName
                 SocialNetwork.SocialNetworkName.ViewValue = SocialNetwork.SocialNetworkName.CurrentValue
@@ -563,7 +563,7 @@ Public Class SocialNetworkview
             End If
 
             ' Call Row Rendered event
-            If (SocialNetwork.RowType <> 6) Then ' Not aggregate init
+            If (SocialNetwork.RowType <> EW_ROWTYPE_AGGREGATEINIT) Then ' Not aggregate init
                 SocialNetwork.Row_Rendered()
             End If
         End Sub

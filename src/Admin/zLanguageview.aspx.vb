@@ -385,7 +385,7 @@ Public Class zLanguageview
             If sReturnUrl <> "" Then Page_Terminate(sReturnUrl)
 
             ' Render row
-            zLanguage.RowType = 1 ' View
+            zLanguage.RowType = EW_ROWTYPE_VIEW ' View
             zLanguage.ResetAttrs()
             RenderRow()
 
@@ -457,7 +457,7 @@ Public Class zLanguageview
             ' Call Row_Rendering event
             zLanguage.Row_Rendering()
 
-            If (zLanguage.RowType = 1) Then  ' View row
+            If (zLanguage.RowType = EW_ROWTYPE_VIEW) Then  ' View row
 
                 ' LanguageID
                 zLanguage.LanguageID.ViewValue = zLanguage.LanguageID.CurrentValue
@@ -582,7 +582,7 @@ Public Class zLanguageview
             End If
 
             ' Call Row Rendered event
-            If (zLanguage.RowType <> 6) Then ' Not aggregate init
+            If (zLanguage.RowType <> EW_ROWTYPE_AGGREGATEINIT) Then ' Not aggregate init
                 zLanguage.Row_Rendered()
             End If
         End Sub
