@@ -59,7 +59,7 @@ Namespace ASP
             writer.Write(Language.Phrase("Edit"))
             writer.Write("&nbsp;")
             writer.Write(Language.Phrase("TblTypeTABLE"))
-            writer.Write(CType(ClientContactType, AspNetMaker9_Travel_System_Centralized.cTable).TableCaption)
+            writer.Write(ClientContactType.TableCaption)
             writer.Write("</p>" & vbCrLf & "<p class=""aspnetmaker""><a href=""")
             writer.Write(ClientContactType.ReturnUrl)
             writer.Write(""">")
@@ -70,7 +70,7 @@ Namespace ASP
             Me.WriteUTF8ResourceString(writer, 10351, 464, True)
             If ClientContactType.TypeName.Visible Then
                 writer.Write(vbCrLf & vbTab & "<tr id=""r_TypeName""")
-                writer.Write(CType(ClientContactType, AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+                writer.Write(ClientContactType.RowAttributes)
                 writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
                 writer.Write(ClientContactType.TypeName.FldCaption)
                 ' Only TypeName carries the required marker.
@@ -88,7 +88,7 @@ Namespace ASP
             End If
             If ClientContactType.Sort.Visible Then
                 writer.Write(vbCrLf & vbTab & "<tr id=""r_Sort""")
-                writer.Write(CType(ClientContactType, AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+                writer.Write(ClientContactType.RowAttributes)
                 writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
                 writer.Write(ClientContactType.Sort.FldCaption)
                 writer.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -103,7 +103,7 @@ Namespace ASP
             End If
             If ClientContactType.Show.Visible Then
                 writer.Write(vbCrLf & vbTab & "<tr id=""r_Show""")
-                writer.Write(CType(ClientContactType, AspNetMaker9_Travel_System_Centralized.cTable).RowAttributes)
+                writer.Write(ClientContactType.RowAttributes)
                 writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
                 writer.Write(ClientContactType.Show.FldCaption)
                 writer.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")

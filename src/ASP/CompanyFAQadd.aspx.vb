@@ -66,7 +66,7 @@ Public Class CompanyFAQadd
         writer.Write(Language.Phrase("Add"))
         writer.Write("&nbsp;")
         writer.Write(Language.Phrase("TblTypeTABLE"))
-        writer.Write(CType(CompanyFAQ, cTable).TableCaption)
+        writer.Write(CompanyFAQ.TableCaption)
         writer.Write("</p>" & vbCrLf & "<p class=""aspnetmaker""><a href=""")
         writer.Write(CompanyFAQ.ReturnUrl)
         writer.Write(""">")
@@ -78,7 +78,7 @@ Public Class CompanyFAQadd
             "<table id=""tbl_CompanyFAQadd"" class=""ewTable"">" & vbCrLf)
         If CompanyFAQ.CompanyID.Visible Then ' CompanyID
             writer.Write(vbCrLf & vbTab & "<tr id=""r_CompanyID""")
-            writer.Write(CType(CompanyFAQ, cTable).RowAttributes)
+            writer.Write(CompanyFAQ.RowAttributes)
             writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
             writer.Write(CompanyFAQ.CompanyID.FldCaption)
             writer.Write(Language.Phrase("FieldRequiredIndicator"))
@@ -116,7 +116,7 @@ Public Class CompanyFAQadd
         End If
         If CompanyFAQ.FAQName_Unused.Visible Then ' FAQName_Unused
             writer.Write(vbCrLf & vbTab & "<tr id=""r_FAQName_Unused""")
-            writer.Write(CType(CompanyFAQ, cTable).RowAttributes)
+            writer.Write(CompanyFAQ.RowAttributes)
             writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
             writer.Write(CompanyFAQ.FAQName_Unused.FldCaption)
             writer.Write(Language.Phrase("FieldRequiredIndicator"))
@@ -133,7 +133,7 @@ Public Class CompanyFAQadd
         End If
         If CompanyFAQ.Sort.Visible Then ' Sort
             writer.Write(vbCrLf & vbTab & "<tr id=""r_Sort""")
-            writer.Write(CType(CompanyFAQ, cTable).RowAttributes)
+            writer.Write(CompanyFAQ.RowAttributes)
             writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
             writer.Write(CompanyFAQ.Sort.FldCaption)
             writer.Write(Language.Phrase("FieldRequiredIndicator"))
@@ -150,7 +150,7 @@ Public Class CompanyFAQadd
         End If
         If CompanyFAQ.Show.Visible Then ' Show
             writer.Write(vbCrLf & vbTab & "<tr id=""r_Show""")
-            writer.Write(CType(CompanyFAQ, cTable).RowAttributes)
+            writer.Write(CompanyFAQ.RowAttributes)
             writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
             writer.Write(CompanyFAQ.Show.FldCaption)
             writer.Write("</td>" & vbCrLf & vbTab & vbTab & "<td")
@@ -172,7 +172,7 @@ Public Class CompanyFAQadd
         End If
         If CompanyFAQ.ApplicationIDs.Visible Then ' ApplicationIDs
             writer.Write(vbCrLf & vbTab & "<tr id=""r_ApplicationIDs""")
-            writer.Write(CType(CompanyFAQ, cTable).RowAttributes)
+            writer.Write(CompanyFAQ.RowAttributes)
             writer.Write(">" & vbCrLf & vbTab & vbTab & "<td class=""ewTableHeader"">")
             writer.Write(CompanyFAQ.ApplicationIDs.FldCaption)
             writer.Write(Language.Phrase("FieldRequiredIndicator"))

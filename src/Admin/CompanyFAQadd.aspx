@@ -39,7 +39,7 @@ CompanyFAQ_add.ValidateRequired = true; // uses JavaScript validation
 //-->
 </script>
 <form name="fCompanyFAQadd" id="fCompanyFAQadd" action="CompanyFAQadd.aspx" method="post" onsubmit="return CompanyFAQ_add.Validate(this);">
-<p><span id="ewPageCaption"><%= Language.Phrase("Add") %>&nbsp;<%= Language.Phrase("TblTypeTABLE") %><%= CType(CompanyFAQ, cTable).TableCaption %></p>
+<p><span id="ewPageCaption"><%= Language.Phrase("Add") %>&nbsp;<%= Language.Phrase("TblTypeTABLE") %><%= CompanyFAQ.TableCaption %></p>
 <p class="aspnetmaker"><a href="<%= CompanyFAQ.ReturnUrl %>"><%= Language.Phrase("GoBack") %></a></p>
 <%
 CompanyFAQ_add.ShowPageHeader()
@@ -48,7 +48,7 @@ CompanyFAQ_add.ShowMessage()
 <div class="ewGrid"><table class="ewBox"><tr><td>
 <table id="tbl_CompanyFAQadd" class="ewTable">
 <% If CompanyFAQ.CompanyID.Visible Then ' CompanyID %>
-	<tr id="r_CompanyID"<%= CType(CompanyFAQ, cTable).RowAttributes %>>
+	<tr id="r_CompanyID"<%= CompanyFAQ.RowAttributes %>>
 		<td class="ewTableHeader"><%= CompanyFAQ.CompanyID.FldCaption %><%= Language.Phrase("FieldRequiredIndicator")%></td>
 		<td<%= CompanyFAQ.CompanyID.CellAttributes%>><span id="el_CompanyID">
 <select id="x_CompanyID" name="x_CompanyID"<%= CompanyFAQ.CompanyID.EditAttributes %>>
@@ -74,7 +74,7 @@ If ew_IsArrayList(CompanyFAQ.CompanyID.EditValue) Then
 	</tr>
 <% End If %>
 <% If CompanyFAQ.FAQName_Unused.Visible Then ' FAQName_Unused %>
-	<tr id="r_FAQName_Unused"<%= CType(CompanyFAQ, cTable).RowAttributes %>>
+	<tr id="r_FAQName_Unused"<%= CompanyFAQ.RowAttributes %>>
 		<td class="ewTableHeader"><%= CompanyFAQ.FAQName_Unused.FldCaption %><%= Language.Phrase("FieldRequiredIndicator")%></td>
 		<td<%= CompanyFAQ.FAQName_Unused.CellAttributes%>><span id="el_FAQName_Unused">
 <input type="text" name="x_FAQName_Unused" id="x_FAQName_Unused" size="30" maxlength="100" value="<%= CompanyFAQ.FAQName_Unused.EditValue %>"<%= CompanyFAQ.FAQName_Unused.EditAttributes %> />
@@ -82,7 +82,7 @@ If ew_IsArrayList(CompanyFAQ.CompanyID.EditValue) Then
 	</tr>
 <% End If %>
 <% If CompanyFAQ.Sort.Visible Then ' Sort %>
-	<tr id="r_Sort"<%= CType(CompanyFAQ, cTable).RowAttributes %>>
+	<tr id="r_Sort"<%= CompanyFAQ.RowAttributes %>>
 		<td class="ewTableHeader"><%= CompanyFAQ.Sort.FldCaption %><%= Language.Phrase("FieldRequiredIndicator")%></td>
 		<td<%= CompanyFAQ.Sort.CellAttributes%>><span id="el_Sort">
 <input type="text" name="x_Sort" id="x_Sort" size="30" value="<%= CompanyFAQ.Sort.EditValue %>"<%= CompanyFAQ.Sort.EditAttributes %> />
@@ -90,7 +90,7 @@ If ew_IsArrayList(CompanyFAQ.CompanyID.EditValue) Then
 	</tr>
 <% End If %>
 <% If CompanyFAQ.Show.Visible Then ' Show %>
-	<tr id="r_Show"<%= CType(CompanyFAQ, cTable).RowAttributes %>>
+	<tr id="r_Show"<%= CompanyFAQ.RowAttributes %>>
 		<td class="ewTableHeader"><%= CompanyFAQ.Show.FldCaption %></td>
 		<td<%= CompanyFAQ.Show.CellAttributes%>><span id="el_Show">
 <% If ew_SameStr(CompanyFAQ.Show.CurrentValue, "1") Then
@@ -103,7 +103,7 @@ End If %>
 	</tr>
 <% End If %>
 <% If CompanyFAQ.ApplicationIDs.Visible Then ' ApplicationIDs %>
-	<tr id="r_ApplicationIDs"<%= CType(CompanyFAQ, cTable).RowAttributes %>>
+	<tr id="r_ApplicationIDs"<%= CompanyFAQ.RowAttributes %>>
 		<td class="ewTableHeader"><%= CompanyFAQ.ApplicationIDs.FldCaption %><%= Language.Phrase("FieldRequiredIndicator")%></td>
 		<td<%= CompanyFAQ.ApplicationIDs.CellAttributes%>><span id="el_ApplicationIDs">
 <div id="tp_x_ApplicationIDs" class="<%= "ewTemplate" %>"><input type="checkbox" name="x_ApplicationIDs" id="x_ApplicationIDs" value="{value}"<%= CompanyFAQ.ApplicationIDs.EditAttributes %> /></div>
