@@ -10,15 +10,15 @@ Namespace ASP
         ''' Shared across all requests, so the resource and the dependency list are loaded by the
         ''' first instance only.
         ''' </summary>
-        Private Shared initialized As Boolean
-        Private Shared stringResource As Object
-        Private Shared fileDependencies As Object
+        Private Shared __initialized As Boolean
+        Private Shared __stringResource As Object
+        Private Shared __fileDependencies As Object
 
         <DebuggerNonUserCode()>
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/Admin/ClientContactTypeedit.aspx"
-            If Not initialized Then
-                stringResource = Me.ReadStringResource()
+            If Not __initialized Then
+                __stringResource = Me.ReadStringResource()
                 Dim dependencies As String() = New String(5) {}
                 dependencies(0) = "~/Admin/ClientContactTypeedit.aspx"
                 dependencies(1) = "~/Admin/ewmenu.ascx"
@@ -28,8 +28,8 @@ Namespace ASP
                 dependencies(5) = "~/Admin/ClientContactTypeedit.aspx.vb"
                 ' A change to any listed file invalidates this page, including the master page and
                 ' the menu control it embeds.
-                fileDependencies = Me.GetWrappedFileDependencies(dependencies)
-                initialized = True
+                __fileDependencies = Me.GetWrappedFileDependencies(dependencies)
+                __initialized = True
             End If
             ' The value is in seconds and is set again on every construction.
             Me.Server.ScriptTimeout = 30000000
@@ -150,9 +150,9 @@ Namespace ASP
         Protected Overrides Sub FrameworkInitialize()
             MyBase.FrameworkInitialize()
             ' Must run before rendering, since every resource slice is read through this pointer.
-            Me.SetStringResourcePointer(stringResource, 0)
+            Me.SetStringResourcePointer(__stringResource, 0)
             BuildControlTree(Me)
-            Me.AddWrappedFileDependencies(fileDependencies)
+            Me.AddWrappedFileDependencies(__fileDependencies)
         End Sub
 
         <DebuggerNonUserCode()>
