@@ -353,7 +353,6 @@ Public Class ApplicationPhotoview
             ' options while exporting.
             gsExport = ApplicationPhoto.Export ' Get export parameter, used in header
             gsExportFile = ApplicationPhoto.TableVar ' Get export file, used in header
-            Dim sContentType As String = IIf(ew_NotEmpty("utf-8"), ";charset=utf-8", "")
             If ew_Get("PhotoID") <> "" Then
                 ' The export file name joins TableVar and the key with "_". PhotoID 12 gives
                 ' "<TableVar>_12"; without a key it is TableVar alone.
@@ -411,7 +410,6 @@ Public Class ApplicationPhotoview
         '
         Public Sub Page_Main()
             Dim sReturnUrl As String = ""
-            Dim bMatchRecord As Boolean = False
             If IsPageRequest() Then ' Validate request
                 If ew_Get("PhotoID") <> "" Then
                     ' Without PhotoID the return URL is set to the list, but the load below still

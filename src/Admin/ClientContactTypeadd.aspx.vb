@@ -261,18 +261,17 @@ Partial Public Class ClientContactTypeadd
             ParentPage.Page_Unloaded()
 
             ' Page Redirecting event
-            Dim sRedirectUrl As String = url
             ' Page_Redirecting can change the target or clear it; an empty URL means cleanup only,
             ' with no redirect.
-            Page_Redirecting(sRedirectUrl)
+            Page_Redirecting(url)
 
             ' Cleanup
             Conn.Dispose()
             ClientContactType.Dispose()
             Users.Dispose()
-            If ew_NotEmpty(sRedirectUrl) Then
+            If ew_NotEmpty(url) Then
                 HttpContext.Current.Response.Clear()
-                HttpContext.Current.Response.Redirect(sRedirectUrl)
+                HttpContext.Current.Response.Redirect(url)
             End If
         End Sub
 
@@ -605,8 +604,6 @@ Partial Public Class ClientContactTypeadd
 
             ' Load db values from rsold
             Dim rsnew As OrderedDictionary = New OrderedDictionary
-            Dim sFilter As String = ""
-            Dim dr As SqlDataReader = Nothing
             Try
                 ' TypeName
                 ClientContactType.TypeName.SetDbValue(rsnew, ClientContactType.TypeName.CurrentValue, DBNull.Value, False)

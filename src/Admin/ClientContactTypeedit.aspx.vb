@@ -176,15 +176,14 @@ Partial Public Class ClientContactTypeedit
             ParentPage.Page_Unloaded()
 
             ' Page Redirecting event
-            Dim sRedirectUrl As String = url
-            Page_Redirecting(sRedirectUrl)
+            Page_Redirecting(url)
 
             ' Cleanup
             Conn.Dispose()
             ClientContactType.Dispose()
-            If ew_NotEmpty(sRedirectUrl) Then
+            If ew_NotEmpty(url) Then
                 HttpContext.Current.Response.Clear()
-                HttpContext.Current.Response.Redirect(sRedirectUrl)
+                HttpContext.Current.Response.Redirect(url)
             End If
         End Sub
 

@@ -353,7 +353,6 @@ Public Class CompanyApplicationServicesview
             End If
             gsExport = CompanyApplicationServices.Export ' Get export parameter, used in header
             gsExportFile = CompanyApplicationServices.TableVar ' Get export file, used in header
-            Dim sContentType As String = IIf(ew_NotEmpty("utf-8"), ";charset=utf-8", "")
             If ew_Get("ComAppServ_ID") <> "" Then
                 If gsExportFile <> "" Then gsExportFile &= "_"
                 gsExportFile &= ew_Get("ComAppServ_ID")
@@ -407,7 +406,6 @@ Public Class CompanyApplicationServicesview
         '
         Public Sub Page_Main()
             Dim sReturnUrl As String = ""
-            Dim bMatchRecord As Boolean = False
             If IsPageRequest() Then ' Validate request
                 If ew_Get("ComAppServ_ID") <> "" Then
                     CompanyApplicationServices.ComAppServ_ID.QueryStringValue = ew_Get("ComAppServ_ID")

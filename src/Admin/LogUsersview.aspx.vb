@@ -283,8 +283,6 @@ Partial Public Class LogUsersview
             End If
             gsExport = LogUsers.Export ' Get export parameter, used in header
             gsExportFile = LogUsers.TableVar ' Get export file, used in header
-			Dim sContentType As String
-            sContentType = IIf(ew_NotEmpty("utf-8"), ";charset=utf-8", "")
 
 			' Get custom export parameters
             If ew_Get("Id") <> "" Then
@@ -386,7 +384,6 @@ Partial Public Class LogUsersview
         '  Page Main
         ' 
         Sub Page_Main()
-			Dim bLoadCurrentRecord As Boolean = False
             Dim sReturnUrl As String = ""
 
             ' Load current record

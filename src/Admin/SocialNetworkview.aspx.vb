@@ -309,7 +309,6 @@ Public Class SocialNetworkview
             End If
             gsExport = SocialNetwork.Export ' Get export parameter, used in header
             gsExportFile = SocialNetwork.TableVar ' Get export file, used in header
-            Dim sContentType As String = IIf(ew_NotEmpty("utf-8"), ";charset=utf-8", "")
             If ew_Get("SocialNetworkID") <> "" Then
                 If gsExportFile <> "" Then gsExportFile &= "_"
                 gsExportFile &= ew_Get("SocialNetworkID")
@@ -359,7 +358,6 @@ Public Class SocialNetworkview
         '
         Public Sub Page_Main()
             Dim sReturnUrl As String = ""
-            Dim bMatchRecord As Boolean = False
             If IsPageRequest() Then ' Validate request
                 If ew_Get("SocialNetworkID") <> "" Then
                     SocialNetwork.SocialNetworkID.QueryStringValue = ew_Get("SocialNetworkID")

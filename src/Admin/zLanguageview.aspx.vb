@@ -309,7 +309,6 @@ Public Class zLanguageview
             End If
             gsExport = zLanguage.Export ' Get export parameter, used in header
             gsExportFile = zLanguage.TableVar ' Get export file, used in header
-            Dim sContentType As String = IIf(ew_NotEmpty("utf-8"), ";charset=utf-8", "")
             If ew_Get("LanguageID") <> "" Then
                 If gsExportFile <> "" Then gsExportFile &= "_"
                 gsExportFile &= ew_Get("LanguageID")
@@ -359,7 +358,6 @@ Public Class zLanguageview
         '
         Public Sub Page_Main()
             Dim sReturnUrl As String = ""
-            Dim bMatchRecord As Boolean = False
             If IsPageRequest() Then ' Validate request
                 If ew_Get("LanguageID") <> "" Then
                     zLanguage.LanguageID.QueryStringValue = ew_Get("LanguageID")
