@@ -58,8 +58,6 @@ Public Class AgentsDictionarylist
             ' characters, at offset 24640 + 579 = 25219.
             Me.WriteUTF8ResourceString(__w, 25219, 436, True)
         End If
-        If Not AspNetMaker9_Travel_System_Centralized.ew_Empty(AgentsDictionary.Export) AndAlso AgentsDictionary.Export = "print" Then
-        End If
         ' The recordset is loaded before any paging values are worked out, and the paging code
         ' below reads TotalRecs.
         AgentsDictionary_list.Recordset = AgentsDictionary_list.LoadRecordset()
@@ -437,8 +435,7 @@ Public Class AgentsDictionarylist
                     ' rendering one row do not carry over to the next.
                     AgentsDictionary.ResetAttrs()
                     AgentsDictionary.CssClass = ""
-                    If AgentsDictionary.CurrentAction = "gridadd" Then
-                    Else
+                    If AgentsDictionary.CurrentAction <> "gridadd" Then
                         ' Outside gridadd, row values come from the reader's current record. In
                         ' gridadd no record was read, so nothing is loaded.
                         AgentsDictionary_list.LoadRowValues(AgentsDictionary_list.Recordset)
@@ -679,8 +676,6 @@ Public Class AgentsDictionarylist
             End If
         End If
         __w.Write(vbCrLf & "</td></tr></table>" & vbCrLf)
-        If AgentsDictionary.Export = "" AndAlso AgentsDictionary.CurrentAction = "" Then
-        End If
         AgentsDictionary_list.ShowPageFooter()
         ' The startup script block is skipped during export, just like the scripts at the top of
         ' the page.

@@ -192,8 +192,7 @@ Partial Public Class ClientContactTypeadd
             ' Initialize table object (for backward compatibility)
             CurrentTable = ClientContactType
             ' Open connection to the database
-            If (Not (Conn Is Nothing)) Then
-            Else
+            If Conn Is Nothing Then
                 ' A connection is created only when the base page has none yet.
                 Conn = New cConnection
             End If
