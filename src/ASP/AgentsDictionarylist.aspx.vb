@@ -1,4 +1,3 @@
-Imports System.Data.OleDb
 Namespace ASP
 <System.Runtime.CompilerServices.CompilerGlobalScope()>
 Public Class AgentsDictionarylist

@@ -1,7 +1,6 @@
 <%@ Page Language="VB" MasterPageFile="masterpage.master" CodePage="65001" Inherits="ASP.CompanyFAQadd" CodeFile="CompanyFAQadd.aspx.vb" ValidateRequest="false" %>
 <%@ Import namespace="AspNetMaker9_Travel_System_Centralized" %>
 <%@ Import namespace="System.Data" %>
-<%@ Import namespace="System.Data.OleDb" %>
 <%@ Register Src="ewmenu.ascx" TagName="ewmenu" TagPrefix="ewmenu" %>
 <asp:Content runat="server" ID="Content" ContentPlaceHolderID="Content">
 <script language="JavaScript" type="text/javascript">
