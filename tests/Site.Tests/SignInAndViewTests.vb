@@ -1,4 +1,4 @@
-' Issue 2: sign-in, the two first view pages and rights per user level.
+' Sign-in, the application photo and user log views, and rights per user level.
 <Collection("Site")>
 Public Class SignInAndViewTests
     Private ReadOnly Site As SiteFixture
