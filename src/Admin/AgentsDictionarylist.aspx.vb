@@ -290,7 +290,7 @@ Public Class AgentsDictionarylist
             Page_Unload()
             ParentPage.Page_Unloaded()
 
-            ' Global page terminating event (in userfn*.vb)
+            ' Page Redirecting event
             Page_Redirecting(url)
 
             ' Close connection

@@ -385,7 +385,7 @@ Public Class ApplicationPhotoview
             ' connection.
             ParentPage.Page_Unloaded()
 
-            ' Global page terminating event (in userfn*.vb)
+            ' Page Redirecting event
             Page_Redirecting(url)
 
             ' Close connection

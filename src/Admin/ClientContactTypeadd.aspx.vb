@@ -450,7 +450,7 @@ Partial Public Class ClientContactTypeadd
             ClientContactType.TypeName.DbValue = row("TypeName")
             ClientContactType.Sort.DbValue = row("Sort")
             ' Show is normalized to the strings "1" or "0" whatever the database type, to match
-            ' the "1" test in RenderRow and the radio option values below.
+            ' the "1" test in RenderRow and the option values there.
             ClientContactType.Show.DbValue = IIf(ew_ConvertToBool(row("Show")), "1", "0")
         End Sub
 
@@ -704,7 +704,7 @@ Partial Public Class ClientContactTypeadd
 
     End Class
 
-#Region "Property Page for the Page class override"
+#Region "Page Control Events"
 
     '
     '  Page main
@@ -714,7 +714,7 @@ Partial Public Class ClientContactTypeadd
         ' kept in the session.
         ClientContactType_add = New cClientContactType_add(Me)
 
-        ' Table level constants
+        ' Page init
         CurrentPage = ClientContactType_add
 
         ClientContactType_add.Page_Init()

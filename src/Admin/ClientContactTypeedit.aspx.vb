@@ -470,7 +470,7 @@ Partial Public Class ClientContactTypeedit
 
     End Class
 
-#Region "Property Page for the Page class override"
+#Region "Page Control Events"
 
     '
     '  Page main
@@ -478,7 +478,7 @@ Partial Public Class ClientContactTypeedit
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs)
         ClientContactType_edit = New cClientContactType_edit(Me)
 
-        ' Table level constants
+        ' Page init
         CurrentPage = ClientContactType_edit
 
         ClientContactType_edit.Page_Init()

@@ -379,7 +379,7 @@ Public Class CompanyApplicationServicesview
             Page_Unload()
             ParentPage.Page_Unloaded()
 
-            ' Global page terminating event (in userfn*.vb)
+            ' Page Redirecting event
             Page_Redirecting(url)
 
             ' Close connection

@@ -348,7 +348,7 @@ Partial Public Class CompanyFAQadd
 
     End Class
 
-#Region "Property Page for the Page class override"
+#Region "Page Control Events"
 
     '
     '  Page main
@@ -356,7 +356,7 @@ Partial Public Class CompanyFAQadd
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs)
         CompanyFAQ_add = New cCompanyFAQ_add(Me)
 
-        ' Table level constants
+        ' Page init
         CurrentPage = CompanyFAQ_add
 
         CompanyFAQ_add.Page_Init()

@@ -228,7 +228,7 @@ Partial Public Class LogUsersview
             ExportCsvUrl = PageUrl & "export=csv" & sExportFriendlyUrl
             ExportPdfUrl = PageUrl & "export=pdf" & sExportFriendlyUrl
 
-            ' Table object (Conn)
+            ' Open connection to the database
             If Conn Is Nothing Then
                 Conn = New cConnection()
             End If
@@ -315,7 +315,7 @@ Partial Public Class LogUsersview
             ' Page Unload event
             Call Page_Unload()
 
-            ' Global page unloaded event (in userfn10.vb)
+            ' Global page unloaded event
             ParentPage.Page_Unloaded()
 
             ' Page Redirecting event
@@ -497,8 +497,7 @@ Partial Public Class LogUsersview
 					Return False
 				Else
 
-					' Call Row Selected event
-					LoadRowValues(dr)
+					LoadRowValues(dr) ' Load row values
 					Return True
 				End If
 			Catch ex As Exception
@@ -512,9 +511,8 @@ Partial Public Class LogUsersview
         ' Load row values from recordset
 		Sub LoadRowValues(ByRef dr As SqlClient.SqlDataReader)
 			If dr Is Nothing Then Return
-            ' Call Row Selected event
 			Dim row As System.Collections.Specialized.OrderedDictionary = Conn.GetRow(dr)
-            ' Row_Selected runs before any field values are copied.
+            ' Call Row Selected event: it runs before any field values are copied.
             LogUsers.Row_Selected(row)
             LogUsers.Id.DbValue = row("Id")
             LogUsers.DateTime.DbValue = row("DateTime")
@@ -532,13 +530,14 @@ Partial Public Class LogUsersview
 
         ' Render row values based on field settings
         Sub RenderRow()
-            ' Call Row_Rendering event
-            AddUrl = LogUsers.AddUrl
             ' The URLs are captured before Row_Rendering runs.
+            AddUrl = LogUsers.AddUrl
             EditUrl = LogUsers.EditUrl
             CopyUrl = LogUsers.CopyUrl
             DeleteUrl = LogUsers.DeleteUrl
             ListUrl = LogUsers.ListUrl
+
+            ' Call Row_Rendering event
             LogUsers.Row_Rendering()
 
             If LogUsers.RowType = EW_ROWTYPE_VIEW Then ' View row

@@ -286,7 +286,7 @@ Public Class MailingListlist
             Page_Unload()
             ParentPage.Page_Unloaded()
 
-            ' Global page terminating event (in userfn*.vb)
+            ' Page Redirecting event
             Page_Redirecting(url)
 
             ' Close connection

@@ -335,7 +335,7 @@ Public Class zLanguageview
             Page_Unload()
             ParentPage.Page_Unloaded()
 
-            ' Global page terminating event (in userfn*.vb)
+            ' Page Redirecting event
             Page_Redirecting(url)
 
             ' Close connection
