@@ -184,7 +184,7 @@ Public Class ApplicationPhotoview
                 End If
                 Return bValidRequest
             Else
-                ' Without token use every request counts as valid.
+                ' Without token use, every request counts as valid.
                 Return True
             End If
         End Function

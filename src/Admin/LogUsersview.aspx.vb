@@ -209,24 +209,24 @@ Partial Public Class LogUsersview
             ' Table object
             m_Table = LogUsers
             CurrentTable = LogUsers
-            Dim sExportFriendlyUrl As String
+            Dim sExport As String
 
             ' Export URLs
-            sExportFriendlyUrl = ""
+            sExport = ""
             ' The Id from the query string goes into RecKey and, URL-encoded, into every export
             ' link, so an export shows this record. For example, with no token and Id=42 the print
             ' link ends in "?export=print&Id=42".
             If ew_NotEmpty(ew_Get("Id")) Then
                  RecKey("Id") = ew_Get("Id")
-                 sExportFriendlyUrl &= "&Id=" & ew_UrlEncode(RecKey("Id"))
+                 sExport &= "&Id=" & ew_UrlEncode(RecKey("Id"))
             End If
-            ExportPrintUrl = PageUrl & "export=print" & sExportFriendlyUrl
-            ExportHtmlUrl = PageUrl & "export=html" & sExportFriendlyUrl
-            ExportExcelUrl = PageUrl & "export=excel" & sExportFriendlyUrl
-            ExportWordUrl = PageUrl & "export=word" & sExportFriendlyUrl
-            ExportXmlUrl = PageUrl & "export=xml" & sExportFriendlyUrl
-            ExportCsvUrl = PageUrl & "export=csv" & sExportFriendlyUrl
-            ExportPdfUrl = PageUrl & "export=pdf" & sExportFriendlyUrl
+            ExportPrintUrl = PageUrl & "export=print" & sExport
+            ExportHtmlUrl = PageUrl & "export=html" & sExport
+            ExportExcelUrl = PageUrl & "export=excel" & sExport
+            ExportWordUrl = PageUrl & "export=word" & sExport
+            ExportXmlUrl = PageUrl & "export=xml" & sExport
+            ExportCsvUrl = PageUrl & "export=csv" & sExport
+            ExportPdfUrl = PageUrl & "export=pdf" & sExport
 
             ' Open connection to the database
             If Conn Is Nothing Then
